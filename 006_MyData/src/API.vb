@@ -1,0 +1,35 @@
+Public Interface IHelper
+
+    Delegate Sub DataReceiveEventHandler(ByVal buf As Byte())
+    Delegate Sub DisConnectedEventHandler(ByVal sender As Object)
+    Function AutoConnect() As Boolean
+    Sub DisConnect()
+    Sub WriteData(ByVal bt() As Byte)
+    Event DataReceive As DataReceiveEventHandler
+    Sub Close()
+    Property DeviceType() As pubdef.DeviceType
+    Property IsConnectComputer() As Boolean
+
+End Interface
+
+
+
+''' <summary>
+''' Chooses which end comes first when multi-byte values are laid out.
+''' </summary>
+Public Enum endianEnum
+    bigEndian
+    littleEndian
+End Enum
+
+Public Interface Ilanguage
+    ''' <summary>
+    ''' Each screen implements this to switch its own texts to the current language.
+    ''' </summary>
+    Sub Language()
+End Interface
+
+Module API
+    Public Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+
+End Module
