@@ -18,6 +18,15 @@ Public Module CanvasModule
         正常
         曲线编辑
         文件对比
+        ' Names MyData uses for the same modes.
+        Generel = 正常
+        SetCurrLine = 正常
+        分析 = 正常
+        曲线 = 正常
+        CurveAdjust = 曲线编辑
+        曲线分析 = 曲线编辑
+        DuiBi = 文件对比
+        AddDuiBiWduFile = 文件对比
     End Enum
 
     Public Structure GetInfo

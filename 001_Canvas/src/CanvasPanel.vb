@@ -334,7 +334,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
         tmppf = CRect.Location
         If e.Button = MouseButtons.Left Then
             Select Case MouseOperate
-                Case pub.MO.wenqu, pub.MO.temp, pub.MO.slope, pub.MO.wenben, pub.MO.VerticalLine
+                Case pub.MO.wenqu, pub.MO.TimeNoTempUp, pub.MO.slope, pub.MO.wenben, pub.MO.VerticalLine
                     MouseDownP.X = Math.Max(MouseDownP.X, DrawRect.X)
                     ''上下不用限制，但前有要判断是否超边界
                 Case pub.MO.HorizontalLine
@@ -391,7 +391,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             Else
                 If Me.MouseDownP <> Point.Empty Then ''表示鼠标已经按下
                     Select Case Me.MouseOperate
-                        Case pub.MO.wenqu, pub.MO.temp, pub.MO.slope, pub.MO.wenben
+                        Case pub.MO.wenqu, pub.MO.TimeNoTempUp, pub.MO.slope, pub.MO.wenben
                             DrawBiaoZhu(newEP)
                         Case pub.MO.Zoom
                             DrawZoomRect(newEP)
@@ -426,7 +426,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                 ElseIf Me.MouseOperate = pub.MO.wenqu Then
                 ElseIf Me.MouseOperate = pub.MO.wenben Then
                 ElseIf Me.MouseOperate = pub.MO.slope Then
-                ElseIf Me.MouseOperate = pub.MO.temp Then
+                ElseIf Me.MouseOperate = pub.MO.TimeNoTempUp Then
                 Else
                     SelectObj = Nothing
                     If Me.SelectObj Is Nothing Then
@@ -483,7 +483,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                             End If
                             Me.CVS.Image = DisplayImg
                             Me.MouseDownP = Point.Empty
-                        Case pub.MO.temp, pub.MO.slope, pub.MO.wenben, pub.MO.wenqu
+                        Case pub.MO.TimeNoTempUp, pub.MO.slope, pub.MO.wenben, pub.MO.wenqu
                             Dim labelstr As String = String.Empty
                             Dim gs As Graphics = Graphics.FromImage(DisplayImg)
                             Dim f As New Font("宋体", 9)
@@ -500,7 +500,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
 
                             p1.Y = Math.Min(newEP.Y, DrawRect.Bottom - sz.Height \ 2)
                             p1.Y = Math.Max(p1.Y, Me.DrawRect.Top + sz.Height \ 2)
-                            If MouseOperate = pub.MO.temp Then
+                            If MouseOperate = pub.MO.TimeNoTempUp Then
                                 ' temp labels stay horizontal at the press height.
                                 p1.Y = MouseDownP.Y
                             End If
@@ -783,11 +783,11 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
         drawSz.Y = Math.Min(e2.Y, DrawRect.Bottom - sz.Height \ 2)
         drawSz.Y = Math.Max(drawSz.Y, Me.DrawRect.Top + sz.Height \ 2)
 
-        If MouseOperate = pub.MO.temp Then
+        If MouseOperate = pub.MO.TimeNoTempUp Then
             drawSz.Y = MouseDownP.Y
         End If
 
-        If Me.MouseOperate = pub.MO.temp Then
+        If Me.MouseOperate = pub.MO.TimeNoTempUp Then
 
             gs.DrawLine(p, MouseDownP.X, MouseDownP.Y, drawSz.X, MouseDownP.Y)
         Else
@@ -1179,7 +1179,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                 ' Copied so shifting by CRect does not move the stored label.
                 Dim g As LabelInfo = LstLabels(i).Clone
                 Select Case g.Tp
-                    Case pub.MO.temp
+                    Case pub.MO.TimeNoTempUp
                         If Not DisplayTimeLabel Then
                             Continue For
                         End If
@@ -1216,7 +1216,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                 Dim sz As SizeF = gr.MeasureString(tmpstr, _bzFont)
                 ' temp labels also draw vertical lines at both ends and centre the text
                 ' between them.
-                If g.Tp = pub.MO.temp Then
+                If g.Tp = pub.MO.TimeNoTempUp Then
                     gr.DrawLine(p, p1.X, 0, p1.X, DrawRect.Bottom)
                     gr.DrawLine(p, p2.X, 0, p2.X, DrawRect.Bottom)
                     gr.ScaleTransform(1, -1)
@@ -1462,7 +1462,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
 
                                             Case pub.DrawType.dashrect
                                                 MyDrawLines(gr, tmpP, Lines(i).Color)
-                                            Case pub.DrawType.line
+                                            Case pub.DrawType.SucessiveLine
                                                 pen1.Width = 5
                                                 Dim gp1 As New Drawing2D.GraphicsPath
                                                 gp1.AddLines(tmpP)
@@ -1518,7 +1518,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                                         End If
                                     Case pub.DrawType.dashrect
                                         MyDrawLines(gr, tmpP, Lines(i).Color)
-                                    Case pub.DrawType.line
+                                    Case pub.DrawType.SucessiveLine
                                         pen1.Width = 5
                                         Dim gp1 As New Drawing2D.GraphicsPath
                                         gp1.AddLines(tmpP)
@@ -2537,10 +2537,10 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                     Select Case s.Style
                         ' Zone, ramp-up and ramp-down steps add a line at both their start and
                         ' end temperature. A hold step adds one line.
-                        Case TechStyle.温区, TechStyle.降温, TechStyle.升温
+                        Case TechStyle.升温段, TechStyle.降温段, TechStyle.升温斜率
                             TmpPointlst.Add(New PointF(0, s.TempFrom))
                             TmpPointlst.Add(New PointF(0, s.TempTo))
-                        Case TechStyle.恒温
+                        Case TechStyle.以上时间
 
                             TmpPointlst.Add(New PointF(0, s.Temp))
                     End Select

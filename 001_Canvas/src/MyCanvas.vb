@@ -2271,10 +2271,10 @@ Partial Public Class MyCanvas
 
             For Each ti As TechItem In Me.CurrTech.Items
                 Select Case ti.Style
-                    Case TechStyle.FixedGradient, TechStyle.TempZone, TechStyle.TempZone_Index
+                    Case TechStyle.升温斜率, TechStyle.升温段, TechStyle.降温段
                         joinpf.Add(New PointF(0, CSng(ti.TempFrom)))
                         joinpf.Add(New PointF(0, CSng(ti.TempTo)))
-                    Case TechStyle.Point
+                    Case TechStyle.以上时间
                         joinpf.Add(New PointF(0, CSng(ti.Temp)))
                 End Select
             Next

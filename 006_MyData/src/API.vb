@@ -9,18 +9,11 @@ Public Interface IHelper
     Sub Close()
     Property DeviceType() As pubdef.DeviceType
     Property IsConnectComputer() As Boolean
+    Property CurrDevice() As String
 
 End Interface
 
 
-
-''' <summary>
-''' Chooses which end comes first when multi-byte values are laid out.
-''' </summary>
-Public Enum endianEnum
-    bigEndian
-    littleEndian
-End Enum
 
 Public Interface Ilanguage
     ''' <summary>

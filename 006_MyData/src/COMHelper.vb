@@ -87,7 +87,7 @@ Public Class COMHelper
         m = Nothing
     End Sub
 
-    Public Property CurrDevice As String
+    Public Property CurrDevice As String Implements IHelper.CurrDevice
         Set(ByVal value As String)
             Try
                 ' Any assignment replaces the port with a new, closed SerialPort configured

@@ -11,10 +11,10 @@ Public Class ComHardInfo
     ''' throws. The parentheses keep COM1 from matching COM10.
     ''' </summary>
     Public Shared Function get_com_name(ByVal comx As String) As String
-        Dim device_info_set As IntPtr
+        Dim device_info_set As IntPtr = New IntPtr(INVALID_HANDLE_VALUE)
         Try
             Dim p As StringBuilder = New StringBuilder(1000)
-            Dim device_info_data As SP_DEVINFO_DATA = New SP_DEVINFO_DATA()
+            Dim device_info_data As win32_2.SP_DEVINFO_DATA = New win32_2.SP_DEVINFO_DATA()
             ' SetupAPI checks cbSize against its own structure size. 28 is 4 + 16 + 4 + 4, the
             ' 32-bit layout.
             device_info_data.cbSize = 28
@@ -50,21 +50,14 @@ Public Class ComHardInfo
         End Try
         Return String.Empty
     End Function
-    <StructLayout(LayoutKind.Sequential)> _
-    Public Class SP_DEVINFO_DATA
-        Public cbSize As Integer
-        Public classGuid As Guid
-        Public devInst As Integer
-        Public reserved As ULong
-    End Class
     <DllImport("setupapi.dll", EntryPoint:="SetupDiGetClassDevs", SetLastError:=True)> _
     Public Shared Function SetupDiGetClassDevs(ByRef ClassGuid As Guid, ByVal Enumerator As UInt32, ByVal HwndParent As IntPtr, ByVal Flags As UInt32) As IntPtr
     End Function
     <DllImport("setupapi.dll", EntryPoint:="SetupDiEnumDeviceInfo", SetLastError:=True)> _
-    Public Shared Function SetupDiEnumDeviceInfo(ByVal lpInfoSet As IntPtr, ByVal dwIndex As UInt32, ByVal devInfoData As SP_DEVINFO_DATA) As Boolean
+    Public Shared Function SetupDiEnumDeviceInfo(ByVal lpInfoSet As IntPtr, ByVal dwIndex As UInt32, ByVal devInfoData As win32_2.SP_DEVINFO_DATA) As Boolean
     End Function
     <DllImport("setupapi.dll", EntryPoint:="SetupDiGetDeviceRegistryProperty", SetLastError:=True)> _
-    Public Shared Function SetupDiGetDeviceRegistryProperty(ByVal lpInfoSet As IntPtr, ByVal DeviceInfoData As SP_DEVINFO_DATA, ByVal [Property] As UInt32, ByVal PropertyRegDataType As UInt32, ByVal PropertyBuffer As StringBuilder, ByVal PropertyBufferSize As UInt32, ByVal RequiredSize As IntPtr) As Boolean
+    Public Shared Function SetupDiGetDeviceRegistryProperty(ByVal lpInfoSet As IntPtr, ByVal DeviceInfoData As win32_2.SP_DEVINFO_DATA, ByVal [Property] As UInt32, ByVal PropertyRegDataType As UInt32, ByVal PropertyBuffer As StringBuilder, ByVal PropertyBufferSize As UInt32, ByVal RequiredSize As IntPtr) As Boolean
     End Function
     <DllImport("setupapi.dll", EntryPoint:="SetupDiDestroyDeviceInfoList", SetLastError:=True)> _
     Public Shared Function SetupDiDestroyDeviceInfoList(ByVal lpInfoSet As IntPtr) As Integer

@@ -1,7 +1,7 @@
 Public Class Ft232_9326HIDHelper
     Implements IHelper
 
-    Property CurrDevice As String
+    Property CurrDevice As String Implements IHelper.CurrDevice
 
     Public Device As New NewHid_9326_dll
 

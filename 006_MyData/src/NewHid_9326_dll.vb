@@ -117,7 +117,7 @@ Public Class NewHid_9326_dll
     ''' </summary>
     Public Function FindHID() As List(Of String)
         Dim didd As New List(Of String)
-        Dim hDevInfo As IntPtr
+        Dim hDevInfo As IntPtr = New IntPtr(-1)
         Try
             ' hDevInfo获取与匹配的类的设备信息的句柄，HidD_GetHidGuid返回一个hid设备键值用来查找设备
             HidD_GetHidGuid(guidHID)

@@ -21,7 +21,7 @@ Public Class OutPutHelper
             Dim obj = System.Reflection.Missing.Value
             WordDocument = word.Documents.Add(obj, obj, obj, obj)
 
-            Dim mstart = Word.WdUnits.wdStory
+            Dim mstart = Microsoft.Office.Interop.Word.WdUnits.wdStory
             Dim fl = My.Application.Info.DirectoryPath & "\t.jpg"
             Dim link As Object = False
             Dim save As Object = True
@@ -39,7 +39,7 @@ Public Class OutPutHelper
             WordDocument.Application.ActiveDocument.InlineShapes(1).Width = 420
             WordDocument.Application.ActiveDocument.InlineShapes(1).Height = 360
 
-            word.Selection.ParagraphFormat.Alignment = Word.WdParagraphAlignment.wdAlignParagraphRight
+            word.Selection.ParagraphFormat.Alignment = Microsoft.Office.Interop.Word.WdParagraphAlignment.wdAlignParagraphRight
 
             WordDocument.SaveAs(FileName, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj)
             WordDocument.Close(obj, obj, obj)

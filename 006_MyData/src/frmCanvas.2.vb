@@ -11,6 +11,7 @@ Partial Public Class frmCanvas
     ''' Creates the form lazily on first use. FormClosed clears it so the next call builds a new
     ''' form.
     ''' </summary>
+    Private Shared _CurrentFrm As frmCanvas
     Public Shared ReadOnly Property Ins() As frmCanvas
         Get
             If _CurrentFrm Is Nothing Then

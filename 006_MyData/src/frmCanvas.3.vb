@@ -55,7 +55,7 @@ Partial Public Class frmCanvas
             MessageBox.Show(ex.Message)
         End Try
         ' This sits outside the Try, so it runs even when loading fails.
-        win32.RegisterHidNotification(Me.Handle)
+        win32_2.RegisterHidNotification(Me.Handle)
     End Sub
 
     Private Sub lanchanged(ByVal sender As Object, ByVal e As EventArgs)

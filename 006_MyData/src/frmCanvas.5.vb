@@ -41,7 +41,7 @@ Partial Public Class frmCanvas
         tsmDuiBi_Click(tsmDuiBi, Nothing)
     End Sub
 
-    Private Sub lbl_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles HB.ChannelDoubelClick
+    Private Sub lbl_MouseDoubleClick(ByVal sender As Object, ByVal p2 As Object) Handles HB.ChannelDoubelClick
         Dim frm As New frmChannel()
         frm.ShowDialog()
     End Sub
@@ -156,13 +156,13 @@ Partial Public Class frmCanvas
     ''' MyBase.WndProc runs for every message, so default processing is never skipped.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        If m.Msg = win32.WM_DEVICECHANGE Then
+        If m.Msg = win32_2.WM_DEVICECHANGE Then
             Select Case m.WParam.ToInt32()
-                Case win32.DBT_DEVICEREMOVECOMPLETE, win32.DBT_DEVICEARRIVAL, &H8003
+                Case win32_2.DBT_DEVICEREMOVECOMPLETE, win32_2.DBT_DEVICEARRIVAL, &H8003
                     ' Marshal the data from the message pointer to the
                     ' DEV_BROADCAST_HDR structure.
-                    Dim DevBroadcastHdr As DEV_BROADCAST_HDR = Marshal.PtrToStructure(m.LParam, _
-                       GetType(DEV_BROADCAST_HDR))
+                    Dim DevBroadcastHdr As win32_2.DEV_BROADCAST_HDR = Marshal.PtrToStructure(m.LParam, _
+                       GetType(win32_2.DEV_BROADCAST_HDR))
                     ' For device type 3, the name is read as a Unicode string that starts right
                     ' after the fixed-size part of the broadcast structure. This branch does not
                     ' check which of the three events arrived, so any of them disconnects a
@@ -170,7 +170,7 @@ Partial Public Class frmCanvas
                     If DevBroadcastHdr.dbch_devicetype = 3 Then
                         ' The string returned from the structure identifies
                         ' the port associated with the device change event.
-                        Dim s As String = Marshal.PtrToStringUni(New IntPtr(m.LParam.ToInt32() + System.Runtime.InteropServices.Marshal.SizeOf(GetType(DEV_BROADCAST_PORT_Fixed))))
+                        Dim s As String = Marshal.PtrToStringUni(New IntPtr(m.LParam.ToInt32() + System.Runtime.InteropServices.Marshal.SizeOf(GetType(win32_2.DEV_BROADCAST_PORT_Fixed))))
 
                         If Not ModbusHlp.CurrHelper Is Nothing Then
                             If TypeOf ModbusHlp.CurrHelper Is COMHelper Then
@@ -182,16 +182,16 @@ Partial Public Class frmCanvas
                             End If
                         End If
 
-                    ElseIf DevBroadcastHdr.dbch_devicetype = win32.DBT_DEVTYP_DEVICEINTERFACE Then
+                    ElseIf DevBroadcastHdr.dbch_devicetype = win32_2.DBT_DEVTYP_DEVICEINTERFACE Then
 
                         ' For interface broadcasts, the name starts 16 bytes further on than in
                         ' the branch above. Unlike that branch, this one acts only on
                         ' removal-complete, and it compares names case-insensitively.
                         Dim NewString As String = Marshal.PtrToStringUni(New IntPtr(m.LParam.ToInt32 +
-                        (4 * 4) + System.Runtime.InteropServices.Marshal.SizeOf(GetType(win32.DEV_BROADCAST_PORT_Fixed))))
+                        (4 * 4) + System.Runtime.InteropServices.Marshal.SizeOf(GetType(win32_2.DEV_BROADCAST_PORT_Fixed))))
                         Console.WriteLine()
 
-                        If (m.WParam.ToInt32 = win32.DBT_DEVICEREMOVECOMPLETE) Then
+                        If (m.WParam.ToInt32 = win32_2.DBT_DEVICEREMOVECOMPLETE) Then
 
                             If Not ModbusHlp.CurrHelper Is Nothing Then
                                 If ModbusHlp.CurrHelper.CurrDevice.ToUpper = NewString.ToUpper Then
@@ -317,7 +317,7 @@ Partial Public Class frmCanvas
         HB.Refresh()
 
     End Sub
-    Private Sub dt_DataPostionChanged(ByVal senderCanvas As MyCanvas, ByVal al As DataPostion) Handles HB.DataPostionChanged
+    Private Sub dt_DataPostionChanged(ByVal sender As Object, ByVal al As DataPostion) Handles HB.DataPostionChanged
         ' Clamps the canvas row into 0 .. RowCount-1 before scrolling and selecting, so a position
         ' past either end selects the first or last row.
         dgvData.FirstDisplayedScrollingRowIndex = Math.Max(0, Math.Min(al.CurrDataRow, dgvData.RowCount - 1))
@@ -618,6 +618,40 @@ Partial Public Class frmCanvas
                 FillFenXiData(dgvFenxi, Ins.HB.CurrTech)
             End If
         End If
+    End Sub
+
+    Private Sub tsmExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmExit.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' frmConfig has saved cfg and switched the culture; texts are re-applied only when the language
+    ''' changed (as in lanchanged), then the check boxes and tables follow cfg.
+    ''' </summary>
+    Private Sub tsmConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmConfig.Click
+        Dim lan = cfg.CurrLan
+        Dim frm As New frmConfig
+        If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+        If lan <> cfg.CurrLan Then
+            Language()
+            If HB.OM = OpareteModule.AddDuiBiWduFile Then
+                Panel3.SetBounds(Panel3.Left + 170, Panel3.Top, Panel3.Width - 170, Panel3.Height)
+                pnlFileDuiBi.Visible = True
+                SplitContainer1.Panel1Collapsed = False
+            End If
+        End If
+        tsmPWI.Checked = cfg.PWI
+        cbxPWI.Checked = cfg.PWI
+        cbxYuJing.Checked = cfg.YuJing
+        For Each item As TwoPointInfo In HB.LstTwoPoint
+            CaleTwoPoint(item, HB.Lines.ToArray, HB.CurrFileInfo.Interval)
+        Next
+        FillFenXiData(dgvFenxi, HB.CurrTech)
+        FillInfo(HB, dgvInfo)
+        FillData()
+        FillTwoPoint(HB, dgvTwoPoint, HB.LstTwoPoint)
+        FillDeviceInfo(dgvDevice, HB.CurrOven)
+        HB.Refresh()
     End Sub
 
 End Class

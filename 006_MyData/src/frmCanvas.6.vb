@@ -82,14 +82,6 @@ Partial Public Class frmCanvas
         End If
     End Sub
 
-    Private Sub dt_DataPostionChanged(sender As Object, al As Model.DataPostion) Handles HB.DataPostionChanged
-
-    End Sub
-
-
-    Private Sub lbl_MouseDoubleClick(sender As Object, p2 As Object) Handles HB.ChannelDoubelClick
-
-    End Sub
 
     Private Sub cbxTwoPoint_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles cbxTwoPoint.CheckedChanged
         ' The flag is stored even with no file loaded, so it applies once one opens. Only the
@@ -153,7 +145,7 @@ Partial Public Class frmCanvas
     End Sub
 
     Private Sub tsmMoveZoneline_Click(sender As System.Object, e As System.EventArgs) Handles tsmMoveZoneline.Click
-        ChangeMouseOperate(pub.MO.区间)
+        ChangeMouseOperate(Model.pub.MO.区间)
     End Sub
 
     Private Sub HB_TempZoneChanged(sender As Object, p2 As Object) Handles HB.TempZoneChanged

@@ -123,13 +123,13 @@ Public Class frmMain
 
         Select Case m.WParam.ToInt32()
             Case &H8000, &H8004
-                Dim obj = Marshal.PtrToStructure(m.LParam, GetType(DEV_BROADCAST_HDR))
-                Dim broadcatHead As DEV_BROADCAST_HDR = If(obj Is Nothing, New DEV_BROADCAST_HDR, CType(obj, DEV_BROADCAST_HDR))
+                Dim obj = Marshal.PtrToStructure(m.LParam, GetType(win32_2.DEV_BROADCAST_HDR))
+                Dim broadcatHead As win32_2.DEV_BROADCAST_HDR = If(obj Is Nothing, New win32_2.DEV_BROADCAST_HDR, CType(obj, win32_2.DEV_BROADCAST_HDR))
                 ' Type 3 is a port notice, such as a serial port appearing or going away.
                 If broadcatHead.dbch_devicetype = 3 Then
                     ' The port name is a UTF-16 string stored right after the fixed part of the
                     ' port structure.
-                    Dim port As String = Marshal.PtrToStringUni(CType(m.LParam.ToInt32() + Marshal.SizeOf(GetType(DEV_BROADCAST_PORT_Fixed)), IntPtr))
+                    Dim port As String = Marshal.PtrToStringUni(CType(m.LParam.ToInt32() + Marshal.SizeOf(GetType(win32_2.DEV_BROADCAST_PORT_Fixed)), IntPtr))
                     If ModbusHlp.CurrHelper IsNot Nothing Then
                         ' Disconnect only when the current link is a serial helper on that same
                         ' port. Other ports are left connected.
@@ -138,7 +138,7 @@ Public Class frmMain
                         End If
                     End If
                 ElseIf broadcatHead.dbch_devicetype = 5 Then
-                    Dim _deviceInterface As Object = Marshal.PtrToStructure(m.LParam, GetType(DEV_BROADCAST_DEVICEINTERFACE))
+                    Dim _deviceInterface As Object = Marshal.PtrToStructure(m.LParam, GetType(win32_2.DEV_BROADCAST_DEVICEINTERFACE))
 
                     Console.WriteLine()
                     ModbusHlp.Disconnect()

@@ -1,4 +1,3 @@
-Imports MyData.LanManage
 Imports myMultiColHeaderDgv
 Imports Model
 Imports Canvas.MyCanvas

@@ -149,7 +149,7 @@ Public Class frmTech
     End Sub
     Private Sub InitFirstTech()
         lvtech.Items.Clear()
-        Dim stls = {TechStyle.常温, TechStyle.升温降温, TechStyle.波峰焊, TechStyle.波峰焊二段降温, TechStyle.气体流量}
+        Dim stls = {TechStyle.升温段, TechStyle.以上时间, TechStyle.峰值温度, TechStyle.预热区峰值, TechStyle.升温斜率}
         For Each stl In stls
             Dim titm As New TechItem()
             titm.Style = stl
@@ -326,24 +326,24 @@ Public Class frmTech
             End If
             pnTitle.Visible = True
             Select Case titm.Style
-                Case TechStyle.常温
+                Case TechStyle.升温段
                     pnTempFromTo.Visible = True
                     pnTimeFromTo.Visible = True
                     pnDisplaySlope.Visible = True
-                Case TechStyle.升温降温
+                Case TechStyle.以上时间
                     pnTemp.Visible = True
                     pnTimeFromTo.Visible = True
-                Case TechStyle.波峰焊, TechStyle.波峰焊二段降温
+                Case TechStyle.峰值温度, TechStyle.预热区峰值
                     pnTempFromTo.Visible = True
-                Case TechStyle.预热
+                Case TechStyle.主波峰值
                     pnFirstWaveTempFromTo.Visible = True
-                Case TechStyle.锡波
+                Case TechStyle.副波峰值
                     pnSecondWaveTempFromTo.Visible = True
-                Case TechStyle.波峰时间
+                Case TechStyle.主波浸锡时间
                     pnFirstWaveTimeFromTo.Visible = True
-                Case TechStyle.锡波时间
+                Case TechStyle.副波浸锡时间
                     pnSecondWaveTimeFromTo.Visible = True
-                Case TechStyle.气体流量, TechStyle.氮气瓶内压
+                Case TechStyle.升温斜率, TechStyle.降温段
                     pnTempFromTo.Visible = True
                     pnSlopeFromTo.Visible = True
             End Select

@@ -24,26 +24,6 @@ Public Module frmmodule
     Public cfg As Config
     Public ModbusHlp As Helper
 
-    ''' <summary>
-    ''' Field order and widths mirror the Windows DEV_BROADCAST header layout and must not be
-    ''' reordered.
-    ''' </summary>
-    Public Structure DEV_BROADCAST_HDR
-        Public dbch_size As UInt32
-        Public dbch_devicetype As UInt32
-        Public dbch_reserved As UInt32
-    End Structure
-    Public Structure DEV_BROADCAST_DEVICEINTERFACE
-        Public dbcc_size As UInt32
-        Public dbcc_devicetype As UInt32
-        Public dbcc_reserved As UInt32
-        Public dbcc_classguid As String
-    End Structure
-    Public Structure DEV_BROADCAST_PORT_Fixed
-        Public dbcp_size As UInt32
-        Public dbcp_devicetype As UInt32
-        Public dbcp_reserved As UInt32
-    End Structure
     Public Enum TimeUnit
         Second
         Minute
@@ -333,7 +313,7 @@ Public Module frmmodule
                     title = LanManage.Ins.GetString(StringValue.GetValue(fx.Items(index).Style))
                 End If
                 Select Case fx.Items(index).Style
-                    Case TechStyle.LCSJ  ' 升温时间
+                    Case TechStyle.升温段  ' 升温时间
                         Dim tItem = fx.Items(index)
                         title &= String.Format("({0}->{1}℃)", tItem.TempFrom, tItem.TempTo)
                         Dim t1Node As New TreeNode(title)
@@ -359,7 +339,7 @@ Public Module frmmodule
                             t1Node.Nodes.Add("PWI")
                         End If
 
-                    Case TechStyle.SuveStart, TechStyle.SuveEnd ' 保温开始 And 保温结束
+                    Case TechStyle.升温斜率, TechStyle.降温段 ' 保温开始 And 保温结束
                         Dim tItem = fx.Items(index)
                         title &= String.Format("({0}->{1}℃)", tItem.TempFrom, tItem.TempTo)
                         Dim t1Node As New TreeNode(title)
@@ -377,7 +357,7 @@ Public Module frmmodule
                             t1Node.Nodes.Add("PWI")
                         End If
 
-                    Case TechStyle.SuTime ' 速凝时间
+                    Case TechStyle.以上时间 ' 速凝时间
                         Dim tItem = fx.Items(index)
                         title &= String.Format("({0}℃)", tItem.Temp)
                         Dim t1Node As New TreeNode(title)
@@ -396,7 +376,7 @@ Public Module frmmodule
                             t1Node.Nodes.Add("PWI")
                         End If
 
-                    Case TechStyle.FirstWaveTime ' 一次波峰时间
+                    Case TechStyle.主波浸锡时间 ' 一次波峰时间
                         Dim tItem = fx.Items(index)
                         Dim t1Node As New TreeNode(title)
                         headerTree.Nodes.Add(t1Node)
@@ -413,7 +393,7 @@ Public Module frmmodule
                             dgv1.Columns.Add(title & index, "PWI")
                             t1Node.Nodes.Add("PWI")
                         End If
-                    Case TechStyle.SecondWaveTime ' 二次波峰时间
+                    Case TechStyle.副波浸锡时间 ' 二次波峰时间
                         Dim tItem = fx.Items(index)
                         Dim t1Node As New TreeNode(title)
                         headerTree.Nodes.Add(t1Node)
@@ -430,7 +410,7 @@ Public Module frmmodule
                             dgv1.Columns.Add(title & index, "PWI")
                             t1Node.Nodes.Add("PWI")
                         End If
-                    Case TechStyle.SuTemp, TechStyle.FirstWaveUPP  ' 速凝温度  一次波峰顶点温度
+                    Case TechStyle.峰值温度, TechStyle.预热区峰值  ' 速凝温度  一次波峰顶点温度
                         Dim tItem = fx.Items(index)
                         Dim t1Node As New TreeNode(title)
                         headerTree.Nodes.Add(t1Node)
@@ -446,7 +426,7 @@ Public Module frmmodule
                             dgv1.Columns.Add(title & index, "PWI")
                             t1Node.Nodes.Add("PWI")
                         End If
-                    Case TechStyle.SecondWaveUPP  ' 二次波峰顶点温度
+                    Case TechStyle.副波峰值  ' 二次波峰顶点温度
                         Dim tItem = fx.Items(index)
                         Dim t1Node As New TreeNode(title)
                         headerTree.Nodes.Add(t1Node)
@@ -462,7 +442,7 @@ Public Module frmmodule
                             dgv1.Columns.Add(title & index, "PWI")
                             t1Node.Nodes.Add("PWI")
                         End If
-                    Case TechStyle.FirstWaveUPPTemp  ' 一次波峰顶点温度
+                    Case TechStyle.主波峰值  ' 一次波峰顶点温度
                         Dim tItem = fx.Items(index)
                         Dim t1Node As New TreeNode(title)
                         headerTree.Nodes.Add(t1Node)
@@ -548,7 +528,7 @@ Public Module frmmodule
                     For fi = 0 To fx.Items.Count - 1
                         Dim tech = fx.Items(fi)
                         Select Case tech.Style
-                            Case TechStyle.FirstWaveUPP ' 一次波峰顶点温度
+                            Case TechStyle.预热区峰值 ' 一次波峰顶点温度
                                 ' Peak before the split, taken over samples 0 to spl.
                                 Dim tmpUpp As Decimal = CalcMaxTemp(HB.Lines(i).Line, 0, spl)
                                 row.Cells(tcolindex).Value = tmpUpp
@@ -572,7 +552,7 @@ Public Module frmmodule
                                     row.Cells(tcolindex).Style.ForeColor = If(Math.Abs(vp) > 100, Color.Red, Color.Green)
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.FirstWaveUPPTemp ' 一次波峰顶点温度
+                            Case TechStyle.主波峰值 ' 一次波峰顶点温度
                                 Dim vp As Decimal
                                 If HB.Lines(i).MaxTemp >= fx.Tinning AndAlso Not FirstWave.WaveList Is Nothing AndAlso FirstWave.WaveList.Count >= 1 Then
                                     Dim tmpUppX As Decimal
@@ -609,7 +589,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.SecondWaveUPP  ' 二次波峰顶点温度
+                            Case TechStyle.副波峰值  ' 二次波峰顶点温度
                                 Dim vp As Decimal
                                 If HB.Lines(i).MaxTemp >= fx.Tinning AndAlso Not FirstWave.WaveList Is Nothing AndAlso FirstWave.WaveList.Count > 1 Then
                                     Dim tmpUppX As Single = FirstWave.WaveList(0).MaxP.Y
@@ -638,7 +618,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.FirstWaveTime ' 一次波峰时间
+                            Case TechStyle.主波浸锡时间 ' 一次波峰时间
                                 Dim vp As Decimal
                                 If HB.Lines(i).MaxTemp >= fx.Tinning AndAlso Not FirstWave.WaveList Is Nothing AndAlso FirstWave.WaveList.Count >= 1 Then
                                     ' Counts the first run of consecutive samples at or above
@@ -697,7 +677,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.SecondWaveTime ' 二次波峰时间 
+                            Case TechStyle.副波浸锡时间 ' 二次波峰时间 
                                 '选择从启动到一次波峰最高点之间的二次波峰高点
                                 Dim vp As Decimal
                                 If HB.Lines(i).MaxTemp >= fx.Tinning AndAlso Not FirstWave.WaveList Is Nothing AndAlso FirstWave.WaveList.Count > 1 Then
@@ -741,7 +721,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.LCSJ  ' 首先检查是否存在保温
+                            Case TechStyle.升温段  ' 首先检查是否存在保温
 
                                 ' Item1 is the span in samples from the TempFrom crossing to the
                                 ' TempTo crossing.
@@ -784,7 +764,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.SuveStart  '保温开始
+                            Case TechStyle.升温斜率  '保温开始
                                 ' Uses the part after the peak and reports the smallest step slope
                                 ' (Desc False). SuveEnd below uses the first crossings and the
                                 ' largest step slope.
@@ -819,7 +799,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.SuveEnd  '保温结束
+                            Case TechStyle.降温段  '保温结束
                                 Dim rt As Tuple(Of Integer, Integer, Integer) = CheckCross(tech.TempFrom, tech.TempTo, HB.Lines(i).Line)
                                 Dim statusF As Boolean = rt.Item1 > 0
                                 Dim slp As Decimal
@@ -852,7 +832,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.SuTime  ' 速凝时间
+                            Case TechStyle.以上时间  ' 速凝时间
                                 Dim num As Decimal = 0
                                 ' Counts every sample at or above tech.Temp over the whole line,
                                 ' not only one contiguous run. Example: 40 such samples at 0.5 s
@@ -887,7 +867,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.SuTemp ' 速凝温度
+                            Case TechStyle.峰值温度 ' 速凝温度
                                 '取最高温度
                                 row.Cells(tcolindex).Value = HB.Lines(i).MaxTemp
                                 ' Equal limits make ts 0, in which case neither the highlight nor
@@ -1041,7 +1021,7 @@ Public Module frmmodule
                 If String.IsNullOrEmpty(title) Then
                     title = LanManage.Ins.GetString(fx.Items(i).Style.ToString)
                 End If
-                If fx.Items(i).Style = TechStyle.LCSJ OrElse fx.Items(i).Style = TechStyle.SuveStart Then
+                If fx.Items(i).Style = TechStyle.升温段 OrElse fx.Items(i).Style = TechStyle.升温斜率 Then
                     Dim tItem = fx.Items(i)
                     title &= String.Format("({0}->{1}℃)", tItem.TempFrom, tItem.TempTo)
                     Dim t1Node As New TreeNode(title)
@@ -1064,7 +1044,7 @@ Public Module frmmodule
                         dgv1.Columns(dgv1.Columns.Count - 1).Width = columnW
                     End If
 
-                ElseIf fx.Items(i).Style = TechStyle.SuTime Then
+                ElseIf fx.Items(i).Style = TechStyle.以上时间 Then
                     Dim tItem = fx.Items(i)
                     title &= String.Format("({0}℃)", tItem.Temp)
                     Dim t1Node As New TreeNode(title)
@@ -1079,7 +1059,7 @@ Public Module frmmodule
                         t1Node.Nodes.Add("PWI")
                         dgv1.Columns(dgv1.Columns.Count - 1).Width = columnW
                     End If
-                ElseIf fx.Items(i).Style = TechStyle.SuTemp Then
+                ElseIf fx.Items(i).Style = TechStyle.峰值温度 Then
                     Dim tItem = fx.Items(i)
                     title &= "(℃)"
                     Dim t1Node As New TreeNode(title)
@@ -1118,15 +1098,15 @@ Public Module frmmodule
                 If HB.Lines(i).Display AndAlso Not HB.Lines(i).Invalid AndAlso Not HB.Lines(i).ForeCastLine Is Nothing Then
                     For Each ti As Model.TechItem In fx.Items
                         Select Case ti.Style
-                            Case TechStyle.LCSJ, TechStyle.SuveStart
+                            Case TechStyle.升温段, TechStyle.升温斜率
                                 ' New Decimal(2) has three elements. For LCSJ, arr(0) counts the
                                 ' crossings found, and arr(1) and arr(2) hold the X of the
                                 ' TempFrom and TempTo crossings. SuveStart uses only arr(1) and
                                 ' arr(2).
                                 ti.Tag = New Decimal(2) {}
-                            Case TechStyle.SuTime
+                            Case TechStyle.以上时间
                                 ti.Tag = 0
-                            Case TechStyle.SuTemp
+                            Case TechStyle.峰值温度
                                 ti.Tag = 0
                         End Select
                     Next
@@ -1134,7 +1114,7 @@ Public Module frmmodule
                     For idx = 0 To dr.ForeCastLine.Length - 1
                         For Each ti As Model.TechItem In fx.Items
                             Select Case ti.Style
-                                Case TechStyle.LCSJ
+                                Case TechStyle.升温段
                                     '首先检查当前序列是温度序列
                                     Dim arr() As Decimal = ti.Tag
                                     ' findex 0 seeks TempFrom, 1 seeks TempTo, and 2 stops the
@@ -1161,17 +1141,17 @@ Public Module frmmodule
                                             End If
                                         End If
                                     End If
-                                Case TechStyle.SuTime
+                                Case TechStyle.以上时间
                                     If dr.ForeCastLine(idx).Y >= ti.Temp Then
                                         ' One Interval is added for each sample at or above Temp.
                                         ti.Tag = ti.Tag + HB.CurrFileInfo.Interval
                                     End If
-                                Case TechStyle.SuTemp
+                                Case TechStyle.峰值温度
                                     ' Keeps the running maximum, starting from 0.
                                     If dr.ForeCastLine(idx).Y > ti.Tag Then
                                         ti.Tag = CDec(dr.ForeCastLine(idx).Y)
                                     End If
-                                Case TechStyle.SuveStart
+                                Case TechStyle.升温斜率
                                     Dim arr() As Decimal = ti.Tag
                                     ' Until the TempTo crossing is found, each new TempFrom
                                     ' crossing replaces arr(1), so the start is the last TempFrom
@@ -1220,7 +1200,7 @@ Public Module frmmodule
                         Select Case tech.Style
                             ' Writes time, then speed, then PWI, in the same order as the header
                             ' built for LCSJ and SuveStart.
-                            Case TechStyle.LCSJ, TechStyle.SuveStart
+                            Case TechStyle.升温段, TechStyle.升温斜率
                                 Dim arr() As Decimal = tech.Tag
                                 Dim lastSpeed As Decimal
                                 Dim tmpSpeed As Decimal
@@ -1265,7 +1245,7 @@ Public Module frmmodule
                                     tcolindex = tcolindex + 1
                                 End If
 
-                            Case TechStyle.SuTime
+                            Case TechStyle.以上时间
                                 row.Cells(tcolindex).Value = OutputTime(tech.Tag)
                                 Dim vp As Decimal = CalcPWI(tech.Tag, tech.TimeFrom, tech.TimeTo)
                                 If cfg.YuJing AndAlso Math.Abs(vp) > 100 Then
@@ -1286,7 +1266,7 @@ Public Module frmmodule
                                 End If
 
 
-                            Case TechStyle.SuTemp
+                            Case TechStyle.峰值温度
                                 row.Cells(tcolindex).Value = Math.Round(tech.Tag, 1)
                                 Dim vp As Decimal = CalcPWI(tech.Tag, tech.TempFrom, tech.TempTo)
                                 If cfg.YuJing AndAlso Math.Abs(vp) > 100 Then
@@ -1804,33 +1784,6 @@ Public Module frmmodule
             MsgBox(ex.Message)
         End Try
     End Sub
-    ''' <summary>
-    ''' Text colour for a channel-coloured background. Each component is inverted, except values
-    ''' from 111 to 137, which become 0 because their inverse would stay near the same mid grey.
-    ''' Example: R 200 gives 55 and R 120 gives 0. The result is opaque.
-    ''' </summary>
-    Public Function GetFanColor(ByVal c As Color) As Color
-        Dim clr As Integer = Not c.ToArgb
-        Dim r As Byte
-        Dim g As Byte
-        Dim b As Byte
-        If c.R > 110 And c.R < 138 Then
-            r = 0
-        Else
-            r = 255 - c.R
-        End If
-        If c.G > 110 And c.G < 138 Then
-            g = 0
-        Else
-            g = 255 - c.G
-        End If
-        If c.B > 110 And c.B < 138 Then
-            b = 0
-        Else
-            b = 255 - c.B
-        End If
-        Return Color.FromArgb(r, g, b)
-    End Function
     ''' <summary>
     ''' LOAD True matches stored ChannelSet rows to slots whose index equals their Name, and creates
     ''' a default for each empty slot. LOAD False saves every slot, inserting it when the update

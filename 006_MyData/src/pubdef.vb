@@ -90,7 +90,7 @@ Public Module pubdef
     ''' AA 52 01 00 00 00 55.
     ''' </summary>
     Friend Function CreateOrder(ByVal rw As RW, cmd As CMD, Optional d1 As Byte = 0, Optional d2 As Byte = 0, Optional d3 As Byte = 0) As Byte()
-        Using bu As New ByteArray
+        Using bu As New Model.ByteArray
             bu.WriteByte(&HAA)
             bu.WriteByte(rw)
             bu.WriteByte(cmd)
@@ -254,7 +254,7 @@ Public Class DEV_BROADCAST_DEVICEINTERFACE_2
 #End Region
 
     <StructLayout(LayoutKind.Sequential)>
-    Friend Class SP_DEVINFO_DATA
+    Public Class SP_DEVINFO_DATA
         ''' <summary>
         ''' Type: DWORD->unsigned int
         ''' The size, in bytes, of this structure.

@@ -38,37 +38,6 @@ Public Class win32
     Declare Auto Function RegisterDeviceNotification Lib "user32.dll" Alias "RegisterDeviceNotification" (ByVal hRecipient As IntPtr, ByVal NotificationFilter As IntPtr, ByVal Flags As UInt32) As IntPtr
 
     ''' <summary>
-    ''' This is the fixed header of DEV_BROADCAST_PORT, without its variable-length name.
-    ''' </summary>
-    Public Structure DEV_BROADCAST_PORT_Fixed
-        Public dbcp_size As UInteger
-        Public dbcp_devicetype As UInteger
-        Public dbcp_reserved As UInteger
-
-    End Structure
-
-    <StructLayout(LayoutKind.Sequential)>
-    Public Class DEV_BROADCAST_DEVICEINTERFACE
-        Public dbcc_size As UInteger
-        Public dbcc_devicetype As UInteger
-        Public dbcc_reserved As UInteger
-        Public dbcc_classguid As Guid
-        Public dbcc_name As Integer
-
-    End Class
-
-    ' 设备插拔时,有关USB设备信息的数据结构体.
-    <StructLayout(LayoutKind.Sequential)>
-    Public Class DEV_BROADCAST_DEVICEINTERFACE_2
-        Public dbcc_size As Integer
-        Public dbcc_devicetype As Integer
-        Public dbcc_reserved As Integer
-        Public dbcc_classguid As Guid
-        Public dbcc_name As Byte() = New Byte(0) {}
-
-    End Class
-
-    ''' <summary>
     ''' Asks Windows to send HID arrival and removal notices to handle as WM_DEVICECHANGE messages.
     ''' A failure is only written to the console, and exceptions are swallowed.
     ''' </summary>
@@ -76,7 +45,7 @@ Public Class win32
 
         Try
 
-            Dim devBroadcastDeviceInterface As New DEV_BROADCAST_DEVICEINTERFACE_2()
+            Dim devBroadcastDeviceInterface As New win32_2.DEV_BROADCAST_DEVICEINTERFACE_2()
 
             Dim usbGuid As Guid
             Dim size As Integer

@@ -1,0 +1,41 @@
+''' <summary>
+''' Writes the logger's start mode (Module1.StartType). The delay (seconds) or the trigger
+''' temperature (℃) is written first, for the mode that uses it, then the mode itself.
+''' </summary>
+Public Class frmSetStart
+
+    Private Sub frmSetStart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Text = LanManage.Ins.GetString("启动方式")
+        Label1.Text = LanManage.Ins.GetString("启动方式")
+        Label2.Text = LanManage.Ins.GetString("延时时间") & "(S)"
+        Label3.Text = LanManage.Ins.GetString("启动温度") & "(℃)"
+        OK_Button.Text = LanManage.Ins.GetString("确定")
+        Cancel_Button.Text = LanManage.Ins.GetString("取消")
+        ' The item index equals the StartType value (0, 1, 2).
+        For Each t As Module1.StartType In [Enum].GetValues(GetType(Module1.StartType))
+            cbxStartType.Items.Add(GetEnumLanValue(t, cfg.CurrLan))
+        Next
+        Dim cur As Integer = ModbusHlp.StartType
+        cbxStartType.SelectedIndex = If(cur >= 0 AndAlso cur < cbxStartType.Items.Count, cur, 0)
+    End Sub
+
+    Private Sub cbxStartType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxStartType.SelectedIndexChanged
+        nudDelay.Enabled = cbxStartType.SelectedIndex = Module1.StartType.时间触发
+        nudTemp.Enabled = cbxStartType.SelectedIndex = Module1.StartType.温度触发
+    End Sub
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        If Not ModbusHlp.IsConnectComputer Then
+            MessageBox.Show(LanManage.Ins.GetString("请先将仪器连接电脑"), LanManage.Ins.GetString("提示"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+            Return
+        End If
+        Select Case cbxStartType.SelectedIndex
+            Case Module1.StartType.时间触发
+                ModbusHlp.RWDelayStart(pubdef.RW.Write, CInt(nudDelay.Value))
+            Case Module1.StartType.温度触发
+                ModbusHlp.RWTempStart(pubdef.RW.Write, nudTemp.Value)
+        End Select
+        ModbusHlp.RWStartType(pubdef.RW.Write, CByte(cbxStartType.SelectedIndex))
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+    End Sub
+End Class

@@ -1,0 +1,37 @@
+Imports Model
+Imports Canvas
+Imports MyData
+Imports XMLDB
+
+Public Class AnalysisTests
+    <Fact>
+    Public Sub WaveTechFillsPreheatPeakAndBothWaves()
+        MyDataBase.DATAPATH = Path.Combine(Path.GetTempPath(), "MyDataTests")
+        frmmodule.cfg = New Config
+        Dim hb As New MyCanvas
+        hb.CurrFileInfo.FileName = "wave.csv"
+        hb.CurrFileInfo.Interval = 1
+        Dim cold = WaveTests.Curve().Select(Function(p) New PointF(p.X, Math.Min(p.Y, 120))).ToArray
+        hb.Lines.Add(New LineInfo With {.Line = WaveTests.Curve(), .Display = True, .MaxTemp = 250})
+        hb.Lines.Add(New LineInfo With {.Line = cold, .Display = True, .MaxTemp = 120})
+        hb.CurrChannel(0) = New ChannelSet With {.Title = "T1"}
+        hb.CurrChannel(1) = New ChannelSet With {.Title = "T2"}
+        Dim fx As New Tech With {.type = 2, .Tinning = 183}
+        For Each s In {TechStyle.FirstWaveUPP, TechStyle.FirstWaveUPPTemp, TechStyle.SecondWaveUPP, TechStyle.FirstWaveTime, TechStyle.SecondWaveTime}
+            fx.Items.Add(New TechItem(s))
+        Next
+        Dim g As New myMultiColHeaderDgv.MultiColHeaderDgv
+        Dim pn As New Panel
+        pn.Controls.Add(g)
+
+        frmmodule.FillDGV1(hb, g, fx)
+
+        ' The split was computed and stored; preheat peak, main wave (second), chip wave (first),
+        ' and the samples at or above Tinning in the main and the chip wave.
+        Assert.Equal(59, hb.CurrFileInfo.SplitIndex)
+        Dim cells = Function(r As Integer) Enumerable.Range(0, 6).Select(Function(c) CStr(g.Rows(r).Cells(c).Value))
+        Assert.Equal({"T1", "113.5", "250", "240", "7.0", "5.0"}, cells(0))
+        Assert.Equal({"T2", "113.5", "-", "-", "-", "-"}, cells(1))
+        Assert.Equal(6, g.myColHeaderTreeView.Nodes.Count)
+    End Sub
+End Class
