@@ -17,7 +17,7 @@ Public Class AnalysisTests
         hb.CurrChannel(0) = New ChannelSet With {.Title = "T1"}
         hb.CurrChannel(1) = New ChannelSet With {.Title = "T2"}
         Dim fx As New Tech With {.type = 2, .Tinning = 183}
-        For Each s In {TechStyle.FirstWaveUPP, TechStyle.FirstWaveUPPTemp, TechStyle.SecondWaveUPP, TechStyle.FirstWaveTime, TechStyle.SecondWaveTime}
+        For Each s In {TechStyle.预热区峰值, TechStyle.主波峰值, TechStyle.副波峰值, TechStyle.主波浸锡时间, TechStyle.副波浸锡时间}
             fx.Items.Add(New TechItem(s))
         Next
         Dim g As New myMultiColHeaderDgv.MultiColHeaderDgv
