@@ -2182,7 +2182,7 @@ Partial Public Class MyCanvas
                         Next
                     Next
                     If df.Data.Length > maxTime Then maxTime = df.Data.Length
-                    For Each ref As Int32 In Indexs
+                    For Each ref As Int32 In Indexs.Where(Function(r) r < plist.Count)
                         Dim tmpline As New LineInfo
                         Me.Lines.Add(tmpline)
                         With tmpline

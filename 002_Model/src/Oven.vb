@@ -5,7 +5,10 @@
 Public Class Oven
     Inherits ModelBase
     Public Property Zone As New List(Of ZoneInfo)
-    Public Property Speed As Decimal
+    ''' <summary>
+    ''' Single, so a speed of 0 divides to Infinity instead of throwing (frmOven shows a new oven).
+    ''' </summary>
+    Public Property Speed As Single
     ''' <summary>
     ''' Sample where the board enters the first zone; 0 = not set yet.
     ''' </summary>

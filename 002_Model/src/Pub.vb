@@ -19,8 +19,9 @@ Public Module pub
         ResizeTemp = 7 : 调整区间 = 7 : 区间 = 7 : CanvasFocusArea = 7
         Revise = 8 : 钳子 = 8 : CurveAdjust = 8
         TextLabel = 9 : wenben = 9
-        DelLeft = 10 : ClearFromLeft = 10 : SubClipCurveLeft = 10
-        DelRight = 11 : ClearFromRight = 11 : SubClipCurveRight = 11
+        ' The canvases name a cut by the part kept: DelRight keeps the right part (删除鼠标左侧曲线, 10).
+        DelRight = 10 : ClearFromRight = 10 : SubClipCurveLeft = 10
+        DelLeft = 11 : ClearFromLeft = 11 : SubClipCurveRight = 11
         CLineSelectTemp = 12 : TwoPoint = 12
         Hand = 13
         HorizontalLine = 14 : Temp = 14

@@ -138,7 +138,7 @@ Partial Public Class frmCanvas
         If connected Then
             Me.BeginInvoke(New frmmodule.deConnet(AddressOf UpdateConnectSucces), New Object() {True, "已连接"})
         Else
-            Me.BeginInvoke(New frmmodule.deConnet(AddressOf UpdateConnectSucces), New Object() {True, "连接断开"})
+            Me.BeginInvoke(New frmmodule.deConnet(AddressOf UpdateConnectSucces), New Object() {False, "连接断开"})
         End If
 
     End Sub

@@ -95,12 +95,17 @@ Partial Public Class frmCanvas
         Dim l As List(Of Tech) = MyDataBase.SelectAll(Of Tech)()
         If Not l Is Nothing AndAlso l.Count > 0 Then
             HB.CurrTech = l(0)
+        Else
+            HB.CurrTech = New Tech
         End If
     End Sub
     Private Sub LoadOven()
         Dim l As List(Of Oven) = MyDataBase.SelectAll(Of Oven)()
         If Not l Is Nothing AndAlso l.Count > 0 Then
             HB.CurrOven = l(0)
+        Else
+            ' No stored oven/recipe yet (fresh DATA): empty ones, so a CSV can be opened.
+            HB.CurrOven = New Oven
         End If
     End Sub
     Private Sub HB_CurrInfo(sender As Object, value As String) Handles HB.CurrInfo

@@ -162,7 +162,7 @@ Partial Public Class frmCanvas
                 End If
                 ' Image.FromFile keeps the file open while the image exists. Any failure here is
                 ' swallowed, and the steps already done are kept.
-                picLogo.Image = Image.FromFile(My.Application.Info.DirectoryPath & "\img\" & LogName)
+                picLogo.Image = Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "img", LogName))
                 ' Only the file name is stored. The full path is always rebuilt from the img
                 ' folder.
                 picLogo.Tag = LogName
@@ -266,6 +266,7 @@ Partial Public Class frmCanvas
         If HB.CurrFileInfo.FileName Is Nothing Then Exit Sub
         PDialog.Document = PDocument
         If PDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+            pr.init()
             PDocument.Print()
         End If
     End Sub

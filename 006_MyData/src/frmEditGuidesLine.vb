@@ -29,8 +29,9 @@ Partial Public Class frmEditGuidesLine
             r = dgv.Rows.Add
             row = dgv.Rows(r)
             row.Cells(0).Value = i + 1
-            ' Time is point X times the interval, e.g. X 12 with interval 0.5 gives 6.
-            row.Cells(2).Value = OutputTime(l.PT(0).X * intervalValue)
+            ' Time is point X times the interval, as hh:mm:ss (what OK and the caller parse back),
+            ' e.g. X 12 with interval 0.5 gives 00:00:06.
+            row.Cells(2).Value = SecondToHHMMSS(l.PT(0).X * intervalValue)
             row.Cells(1).Value = Math.Round(l.PT(0).Y, 2)
             row.Cells(3).Value = l.Info
             row.Tag = l.Tp

@@ -1724,18 +1724,18 @@ Public Module frmmodule
                 AddRow(False, v1, v2, dgv1, True)
             End With
 
-            frmCanvas.Ins.picLogo.Image = Image.FromFile(My.Application.Info.DirectoryPath & "\img\" & cfg.Logo)
+            frmCanvas.Ins.picLogo.Image = Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "img", cfg.Logo))
         Catch ex As Exception
         End Try
 
     End Sub
     ''' <summary>
-    ''' p1 and p2 are copies. Their X values are matched against sample X and also used directly as
-    ''' indices into each line. When no sample has exactly p1.X or p2.X, the Y from the previous
-    ''' line is kept.
+    ''' p1 and p2 are copies. Their X values, rounded to whole sample indexes (the mouse gives
+    ''' fractions), are matched against sample X and also used directly as indices into each line.
     ''' </summary>
     Public Sub FillTime2FenXi(ByVal HB As MyCanvas, ByRef dgv As DataGridView, ByVal p1 As PointF, ByVal p2 As PointF)
         If HB.Lines Is Nothing Then Exit Sub
+        p1.X = CInt(p1.X) : p2.X = CInt(p2.X)
         Try
             dgv.RowHeadersWidth = 75
             Dim i As Integer
@@ -1802,8 +1802,11 @@ Public Module frmmodule
                     Next
                     ' A slot that already holds a channel and has no stored row keeps its channel.
                     If frmCanvas.Ins.HB.CurrChannel(i) Is Nothing Then
-
+                        ' No stored row (fresh DATA folder): a visible colour and a title, stored for the other readers.
                         frmCanvas.Ins.HB.CurrChannel(i) = New ChannelSet : frmCanvas.Ins.HB.CurrChannel(i).Name = i
+                        frmCanvas.Ins.HB.CurrChannel(i).Title = "CH" & (i + 1)
+                        frmCanvas.Ins.HB.CurrChannel(i).color = Color.FromName(Split("Red,Blue,Green,DarkOrange,Purple,Brown,Magenta,DarkCyan,Olive,Navy,Maroon,Teal,Crimson,RoyalBlue,ForestGreen,Chocolate,DarkViolet,Sienna,DeepPink,SteelBlue,DarkGoldenrod,MidnightBlue,OrangeRed,SeaGreen", ",")(i))
+                        MyDataBase.Insert(Of ChannelSet)(frmCanvas.Ins.HB.CurrChannel(i))
                     End If
                 Next
             Else
@@ -1868,8 +1871,8 @@ Public Module frmmodule
     ''' <returns></returns>
     Public Function GetTongDaoNum(ByVal fn() As String) As Integer
         ' Both file kinds count two non-channel columns, which are removed at the end. A .csv
-        ' contributes the field count of its first line, kept as a maximum. A .dat sets the count
-        ' outright, replacing earlier values. No readable file gives -2.
+        ' contributes the field count of its first line, a .dat its channel count plus two; the
+        ' maximum is kept. No readable file gives -2.
         Dim maxc As Integer
         For i = 0 To fn.Length - 1
             If Not fn(i) Is Nothing Then
@@ -1886,7 +1889,7 @@ Public Module frmmodule
                 ElseIf Path.GetExtension(fn(i)).ToLower = ".dat" Then
                     Dim str As String = My.Computer.FileSystem.ReadAllText(fn(i), System.Text.Encoding.UTF8)
                     Dim d As DataFile = XmlDataBase.XmlDeserialize(Of DataFile)(str)
-                    maxc = d.Data.ChannelNum + 2
+                    maxc = Math.Max(maxc, d.Data.ChannelNum + 2)
 
                 End If
             End If

@@ -190,7 +190,10 @@ below:
         For i As Integer = 0 To bmplst.Count - 1
             gb.DrawImage(bmplst(i), 0, i * 827)
         Next
-        bmp.Save(FL)
+        ' Through a stream, so Mono maps the backslash paths too; PNG, as Save(FL) writes a new bitmap.
+        Using fs As IO.FileStream = IO.File.Create(FL)
+            bmp.Save(fs, Imaging.ImageFormat.Png)
+        End Using
     End Sub
 
 
@@ -569,10 +572,10 @@ below:
         If Not drawLZ Then
             ' The chart fills the left three quarters below the 25 px title line, with a 2 px
             ' inset.
-            rect_c = New Rectangle(uRect.X + 2, uRect.Y + 25 + 2, pRect.Width \ 4 * 3 - 4, uRect.Height - 25 - 4)
+            rect_c = New Rectangle(uRect.X + 2, uRect.Y + 25 + 2, (pRect.Width \ 4) * 3 - 4, uRect.Height - 25 - 4)
         Else
             ' Reserves 85 px under the chart for the oven table: its 22 px title plus 54 px.
-            rect_c = New Rectangle(uRect.X + 2, uRect.Y + 25 + 2, pRect.Width \ 4 * 3 - 4, uRect.Height - 25 - 4 - 85)
+            rect_c = New Rectangle(uRect.X + 2, uRect.Y + 25 + 2, (pRect.Width \ 4) * 3 - 4, uRect.Height - 25 - 4 - 85)
 
         End If
         ' Moves the origin so the canvas drawn from (0, 0) lands in rect_c.

@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft Word's interop assembly (Word is a host program that is not to be had here):
 ' only the members OutPutHelper.SavetoDoc calls. SaveAs writes the document as RTF with each
-' picture embedded as a JPEG.
+' picture embedded as a JPEG (or PNG).
 Imports System.IO
 Imports System.Text
 
@@ -88,7 +88,7 @@ Public Class Document
         Dim sb As New StringBuilder("{\rtf1\ansi\deff0")
         Dim align = {"\ql", "\qc", "\qr"}(Application.Selection.ParagraphFormat.Alignment)
         For Each s In InlineShapes
-            sb.Append("{\pard" & align & "{\pict\jpegblip\picwgoal" & CInt(s.Width * 20) & "\pichgoal" & CInt(s.Height * 20) & " ")
+            sb.Append("{\pard" & align & "{\pict" & If(s.Data(0) = &H89, "\pngblip", "\jpegblip") & "\picwgoal" & CInt(s.Width * 20) & "\pichgoal" & CInt(s.Height * 20) & " ")
             sb.Append(BitConverter.ToString(s.Data).Replace("-", "")).Append("}\par}")
         Next
         File.WriteAllText(CStr(FileName), sb.Append("}").ToString(), Encoding.ASCII)
