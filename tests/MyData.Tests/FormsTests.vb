@@ -18,6 +18,9 @@ Public Class FormsTests
             Application.DoEvents()
             Dim file = f.MainMenuStrip.Items(0)
             Assert.Equal("文件", file.Text)
+            frmmodule.cfg.CurrLan = Module1.Language.En
+            MyDataBase.Update(Of Config)(frmmodule.cfg)
+            Assert.Equal(Module1.Language.En, MyDataBase.SelectAll(Of Config)()(0).CurrLan)
             LanManage.Ins.SetLanguage(Module1.Language.En)
             f.Language()
             Assert.Equal("File", file.Text)
