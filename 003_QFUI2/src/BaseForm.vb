@@ -146,7 +146,7 @@ Public Class BaseForm
         If Me.Width <= 0 Then Return
         If Me.Height <= 0 Then Return
         ' 保证背景是最大化时全屏
-        If (backimg.Width <> Me.Width OrElse backimg.Height <> Me.Height) Then backimg = New Bitmap(Me.Width, Me.Height)
+        If (backimg Is Nothing OrElse backimg.Width <> Me.Width OrElse backimg.Height <> Me.Height) Then backimg = New Bitmap(Me.Width, Me.Height)
         ' Everything is drawn to the off-screen bitmap first and copied in one DrawImage, so no
         ' half-drawn frame reaches the screen.
         Dim g As Graphics = Graphics.FromImage(backimg)
