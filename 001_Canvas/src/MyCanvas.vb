@@ -2149,7 +2149,7 @@ Partial Public Class MyCanvas
                             .Line = plist(ref).ToArray
                             .Color = Me.CurrChannel(Lines.Count - 1).color
                             .Display = True
-                            .MaxTemp = maxWD
+                            .MaxTemp = .Line.Max(Function(t) t.Y)
                             .PenWidth = 1
                             .GP = New System.Drawing.Drawing2D.GraphicsPath()
                             .GP.AddLines(.Line)
@@ -2187,8 +2187,8 @@ Partial Public Class MyCanvas
                         Me.Lines.Add(tmpline)
                         With tmpline
                             .Line = plist(ref).ToArray
-                            .Color = Me.CurrChannel(i).color
-                            .MaxTemp = maxWD
+                            .Color = Me.CurrChannel(Lines.Count - 1).color
+                            .MaxTemp = .Line.Max(Function(t) t.Y)
                             .Display = True
                             .PenWidth = 1
                             .GP = New System.Drawing.Drawing2D.GraphicsPath()
@@ -2402,7 +2402,7 @@ Partial Public Class MyCanvas
         Dim hisMaxHW As Int32 = maxWD
 
         If Me.DisplayWenQuLine Then
-            If Me.CurrOven IsNot Nothing Then hisMaxHW = Math.Max(maxWD, (Aggregate X As ZoneInfo In Me.CurrOven.Zone Into Max(X.Temp)))
+            If Me.CurrOven IsNot Nothing Then hisMaxHW = Math.Max(maxWD, (Aggregate X As ZoneInfo In Me.CurrOven.Zone.DefaultIfEmpty(New ZoneInfo) Into Max(X.Temp)))
         End If
 
         RealRect = New Rectangle(0, CInt(If(minWD > 0, 0, minWD - (hisMaxHW - minWD) * 0.1)), CInt(maxTime + maxTime * 0.01), CInt(Math.Max(50, hisMaxHW + hisMaxHW * 0.1 + If(minWD > 0, 0, (hisMaxHW - minWD) * 0.1 - minWD))))

@@ -242,15 +242,15 @@ Partial Public Class frmCanvas
         If HB.LoadDataFile(CurrDataFile, fn) Then
             HB.CurrTech = CurrDataFile.CurrTech
             ' If the file holds no analysis settings or oven, the first entry in the database is
-            ' used.
+            ' used, or an empty one when none is stored (as LoadTech and LoadOven do).
             If HB.CurrTech Is Nothing Then
                 Dim l As List(Of Tech) = MyDataBase.SelectAll(Of Tech)()
-                If l.Count > 0 Then HB.CurrTech = l(0)
+                HB.CurrTech = If(l.Count > 0, l(0), New Tech)
             End If
             HB.CurrOven = CurrDataFile.CurrOven
             If HB.CurrOven Is Nothing Then
                 Dim l As List(Of Oven) = MyDataBase.SelectAll(Of Oven)()
-                If l.Count > 0 Then HB.CurrOven = l(0)
+                HB.CurrOven = If(l.Count > 0, l(0), New Oven)
             End If
             HB.Refresh()
             If Not HB.Lines Is Nothing Then

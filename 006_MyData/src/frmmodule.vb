@@ -764,9 +764,9 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.升温斜率  '保温开始
+                            Case TechStyle.降温段  '保温开始
                                 ' Uses the part after the peak and reports the smallest step slope
-                                ' (Desc False). SuveEnd below uses the first crossings and the
+                                ' (Desc False). 升温斜率 below uses the first crossings and the
                                 ' largest step slope.
                                 Dim rt As Tuple(Of Integer, Integer, Integer) = LastCheckCross(tech.TempFrom, tech.TempTo, HB.Lines(i).Line)
                                 Dim statusF As Boolean = rt.Item1 > 0
@@ -799,7 +799,7 @@ Public Module frmmodule
                                     End If
                                 End If
                                 tcolindex = tcolindex + 1
-                            Case TechStyle.降温段  '保温结束
+                            Case TechStyle.升温斜率  '保温结束
                                 Dim rt As Tuple(Of Integer, Integer, Integer) = CheckCross(tech.TempFrom, tech.TempTo, HB.Lines(i).Line)
                                 Dim statusF As Boolean = rt.Item1 > 0
                                 Dim slp As Decimal
@@ -944,7 +944,7 @@ Public Module frmmodule
 
         Dim tmpList As New List(Of Single)
         If jg <= 0 Then
-            Dim timelen As Decimal = CType(tTo - tFrom, Decimal) / inteval
+            Dim timelen As Decimal = CType(tTo - tFrom, Decimal) * inteval
             If timelen <> 0 Then
                 sp = Math.Round((Line(tTo).Y - Line(tFrom).Y) / timelen, 1)
             Else
@@ -1021,7 +1021,7 @@ Public Module frmmodule
                 If String.IsNullOrEmpty(title) Then
                     title = LanManage.Ins.GetString(fx.Items(i).Style.ToString)
                 End If
-                If fx.Items(i).Style = TechStyle.升温段 OrElse fx.Items(i).Style = TechStyle.升温斜率 Then
+                If fx.Items(i).Style = TechStyle.升温段 OrElse fx.Items(i).Style = TechStyle.降温段 Then
                     Dim tItem = fx.Items(i)
                     title &= String.Format("({0}->{1}℃)", tItem.TempFrom, tItem.TempTo)
                     Dim t1Node As New TreeNode(title)
@@ -1098,7 +1098,7 @@ Public Module frmmodule
                 If HB.Lines(i).Display AndAlso Not HB.Lines(i).Invalid AndAlso Not HB.Lines(i).ForeCastLine Is Nothing Then
                     For Each ti As Model.TechItem In fx.Items
                         Select Case ti.Style
-                            Case TechStyle.升温段, TechStyle.升温斜率
+                            Case TechStyle.升温段, TechStyle.降温段
                                 ' New Decimal(2) has three elements. For LCSJ, arr(0) counts the
                                 ' crossings found, and arr(1) and arr(2) hold the X of the
                                 ' TempFrom and TempTo crossings. SuveStart uses only arr(1) and
@@ -1151,7 +1151,7 @@ Public Module frmmodule
                                     If dr.ForeCastLine(idx).Y > ti.Tag Then
                                         ti.Tag = CDec(dr.ForeCastLine(idx).Y)
                                     End If
-                                Case TechStyle.升温斜率
+                                Case TechStyle.降温段
                                     Dim arr() As Decimal = ti.Tag
                                     ' Until the TempTo crossing is found, each new TempFrom
                                     ' crossing replaces arr(1), so the start is the last TempFrom
@@ -1200,7 +1200,7 @@ Public Module frmmodule
                         Select Case tech.Style
                             ' Writes time, then speed, then PWI, in the same order as the header
                             ' built for LCSJ and SuveStart.
-                            Case TechStyle.升温段, TechStyle.升温斜率
+                            Case TechStyle.升温段, TechStyle.降温段
                                 Dim arr() As Decimal = tech.Tag
                                 Dim lastSpeed As Decimal
                                 Dim tmpSpeed As Decimal
@@ -1577,7 +1577,7 @@ Public Module frmmodule
             row.DefaultCellStyle.ForeColor = Color.Blue
             row.DefaultCellStyle.Font = New Font("宋体", 11, FontStyle.Bold)
         Else
-            row.Height = 16
+            row.Height = 20
 
         End If
     End Sub

@@ -1,0 +1,113 @@
+Imports System.Reflection
+Imports Model
+Imports Canvas
+Imports MyData
+Imports XMLDB
+Imports Jobs = MyDataTests.FileReportJobsTests
+
+' Jobs of the analysis, info, oven, two-point and data tabs on saved reflow profiles, run through
+' the main window's own code.
+Public Class AnalysisJobsTests
+    ' Rise 25 -> 150 °C at 1.56 °C/s, soak to 185 °C at 0.39 °C/s, 1.5 °C/s to the peak, cooling at
+    ' -2.5 °C/s to 60 °C; one sample every dt seconds.
+    Private Shared Function Reflow(dt As Single, peak As Single) As Single()
+        Dim ys As New List(Of Single), y As Single = 25
+        For Each r In {(1.56F, 150.0F), (0.39F, 185.0F), (1.5F, peak), (-2.5F, 60.0F)}
+            Do While If(r.Item1 > 0, y < r.Item2, y > r.Item2)
+                ys.Add(y) : y += r.Item1 * dt
+            Loop
+            y = r.Item2
+        Next
+        Return ys.ToArray
+    End Function
+
+    ' A downloaded profile as the logger gives it (tenths of °C, big-endian), two channels.
+    Private Shared Function Dat(dt As Single, Optional tech As Tech = Nothing, Optional oven As Oven = Nothing) As String
+        Dim c = {Reflow(dt, 245), Reflow(dt, 250)}, n = c.Min(Function(l) l.Length), b As New ByteArray
+        For Each l In c : For i = 0 To n - 1 : b.WriteShort(CShort(l(i) * 10)) : Next : Next
+        Dim d As New DataFile With {.CurrTech = tech, .CurrOven = oven, .Data = New Model.FileInfo With {
+            .Temp = b.ToArray, .Length = n, .ChannelNum = 2, .Inteval = CDec(dt), .StartTm = New Date(2024, 5, 6, 9, 0, 0)}}
+        Dim fn = Path.Combine(Path.GetTempPath(), "reflow" & Guid.NewGuid().ToString("N") & ".dat")
+        File.WriteAllText(fn, XmlDataBase.XmlSerializer(d))
+        Return fn
+    End Function
+
+    ' Soak time 150 -> 185 °C (60-120 s), heating slope there, cooling slope 220 -> 100 °C, peak.
+    Private Shared Function Recipe() As Tech
+        Dim t As New Tech With {.Name = "R1"}
+        t.Items.Add(New TechItem(TechStyle.升温段) With {.TempFrom = 150, .TempTo = 185, .TimeFrom = 60, .TimeTo = 120, .EnableSlope = False})
+        t.Items.Add(New TechItem(TechStyle.升温斜率) With {.TempFrom = 150, .TempTo = 185, .SlopeFrom = 0.3D, .SlopeTo = 0.5D})
+        t.Items.Add(New TechItem(TechStyle.降温段) With {.TempFrom = 220, .TempTo = 100, .SlopeFrom = -3, .SlopeTo = -2})
+        t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
+        Return t
+    End Function
+
+    Private Shared Function Cells(g As DataGridView, r As Integer) As String()
+        Return Enumerable.Range(0, g.ColumnCount).Select(Function(c) CStr(g.Rows(r).Cells(c).Value)).ToArray
+    End Function
+
+    <Fact>
+    Public Sub FreshDataFolderOpensADatWithoutOvenOrRecipe()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(0.5))
+            Assert.NotNull(Jobs.HB(f).CurrOven)
+            Assert.NotNull(Jobs.HB(f).CurrTech)
+            Assert.Equal(2, Jobs.Friendly(Of DataGridView)(f, "dgvFenxi").Rows.Count)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ZoneLinesWithTheFreshOvenKeepLaterOpens()
+        Using f = Jobs.StartMain()
+            f.OpenCSVFile(Jobs.Csv(3))
+            Jobs.Friendly(Of CheckBox)(f, "cbxWQline").Checked = True
+            f.OpenCSVFile(Jobs.Csv(4))
+            Assert.Equal(4, Jobs.Friendly(Of DataGridView)(f, "dgvFenxi").Rows.Count)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SlopeItemsMeasureHeatingAndCooling()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(1, Recipe()))
+            Dim g = Jobs.Friendly(Of DataGridView)(f, "dgvFenxi")
+            Assert.Equal({"0.4", "-2.5"}, Cells(g, 0).Skip(2).Take(2))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SlopeAtHalfSecondSamplesCountsSeconds()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(0.5, Recipe()))
+            Assert.Equal("-2.5", Cells(Jobs.Friendly(Of DataGridView)(f, "dgvFenxi"), 1)(3))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompareGivesEachLineItsOwnPeakAndColour()
+        Directory.CreateDirectory(Jobs.Dir)
+        Dim hb As New MyCanvas
+        For i = 0 To hb.CurrChannel.Length - 1 : hb.CurrChannel(i) = New ChannelSet With {.color = Color.FromArgb(255, i, 0, 0)} : Next
+        Dim d = XmlDataBase.XmlDeserialize(Of DataFile)(File.ReadAllText(Dat(1)))
+        Assert.True(hb.LoadDuiBiFile(New ArrayList From {Jobs.Csv(2), d}, New List(Of Integer) From {0, 1}))
+        Assert.Equal({202D, 201D, 245D, 250D}, hb.Lines.Select(Function(l) l.MaxTemp))
+        Assert.Equal({0, 1, 2, 3}, hb.Lines.Select(Function(l) CInt(l.Color.R)))
+    End Sub
+
+    <Fact>
+    Public Sub InfoTabRowsAreTallEnoughForTheirText()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(0.5))
+            Dim g = Jobs.Friendly(Of DataGridView)(f, "dgvInfo")
+            Assert.Equal("0.5", CStr(g.Rows(2).Cells(1).Value))
+            For Each r As DataGridViewRow In g.Rows
+                Assert.True(r.Height >= r.GetPreferredHeight(r.Index, DataGridViewAutoSizeRowMode.AllCells, True), CStr(r.Cells(0).Value))
+            Next
+            f.Close()
+        End Using
+    End Sub
+End Class
