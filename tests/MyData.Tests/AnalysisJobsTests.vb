@@ -8,10 +8,10 @@ Imports Jobs = MyDataTests.FileReportJobsTests
 ' Jobs of the analysis, info, oven, two-point and data tabs on saved reflow profiles, run through
 ' the main window's own code.
 Public Class AnalysisJobsTests
-    ' Rise 25 -> 150 °C at 1.56 °C/s, soak to 185 °C at 0.39 °C/s, 1.5 °C/s to the peak, cooling at
+    ' Rise from y to 150 °C at 1.56 °C/s, soak to 185 °C at 0.39 °C/s, 1.5 °C/s to the peak, cooling at
     ' -2.5 °C/s to 60 °C; one sample every dt seconds.
-    Private Shared Function Reflow(dt As Single, peak As Single) As Single()
-        Dim ys As New List(Of Single), y As Single = 25
+    Private Shared Function Reflow(dt As Single, peak As Single, y As Single) As Single()
+        Dim ys As New List(Of Single)
         For Each r In {(1.56F, 150.0F), (0.39F, 185.0F), (1.5F, peak), (-2.5F, 60.0F)}
             Do While If(r.Item1 > 0, y < r.Item2, y > r.Item2)
                 ys.Add(y) : y += r.Item1 * dt
@@ -23,7 +23,7 @@ Public Class AnalysisJobsTests
 
     ' A downloaded profile as the logger gives it (tenths of °C, big-endian), two channels.
     Private Shared Function Dat(dt As Single, Optional tech As Tech = Nothing, Optional oven As Oven = Nothing) As String
-        Dim c = {Reflow(dt, 245), Reflow(dt, 250)}, n = c.Min(Function(l) l.Length), b As New ByteArray
+        Dim c = {Reflow(dt, 245, 25), Reflow(dt, 250, 27)}, n = c.Min(Function(l) l.Length), b As New ByteArray
         For Each l In c : For i = 0 To n - 1 : b.WriteShort(CShort(l(i) * 10)) : Next : Next
         Dim d As New DataFile With {.CurrTech = tech, .CurrOven = oven, .Data = New Model.FileInfo With {
             .Temp = b.ToArray, .Length = n, .ChannelNum = 2, .Inteval = CDec(dt), .StartTm = New Date(2024, 5, 6, 9, 0, 0)}}
@@ -41,6 +41,10 @@ Public Class AnalysisJobsTests
         t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
         Return t
     End Function
+
+    Private Shared Sub Handle(o As Object, name As String, ParamArray args() As Object)
+        o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, args)
+    End Sub
 
     Private Shared Function Cells(g As DataGridView, r As Integer) As String()
         Return Enumerable.Range(0, g.ColumnCount).Select(Function(c) CStr(g.Rows(r).Cells(c).Value)).ToArray
@@ -107,6 +111,78 @@ Public Class AnalysisJobsTests
             For Each r As DataGridViewRow In g.Rows
                 Assert.True(r.Height >= r.GetPreferredHeight(r.Index, DataGridViewAutoSizeRowMode.AllCells, True), CStr(r.Cells(0).Value))
             Next
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpenDatBringsBackCurvesOvenAndRecipe()
+        Dim ov As New Oven With {.Name = "L1", .Speed = 70, .Zone = New List(Of ZoneInfo) From {New ZoneInfo("Z1", 50, 150, 0), New ZoneInfo("Z2", 60, 200, 0)}}
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(1, Recipe(), ov))
+            Assert.Equal(2, Jobs.HB(f).Lines.Count)
+            Assert.Equal({"L1", "R1"}, {Jobs.HB(f).CurrOven.Name, Jobs.HB(f).CurrTech.Name})
+            Assert.Equal({"CH2", "1.5", "0.4", "-2.5", "250"}, Cells(Jobs.Friendly(Of DataGridView)(f, "dgvFenxi"), 1))
+            Dim o = Jobs.Friendly(Of DataGridView)(f, "dgvDevice")
+            Assert.Equal({"Z1", "50", "150", "2", "70"}, {o(1, 0), o(1, 1), o(1, 2), o(1, 4), o(1, 5)}.Select(Function(c) CStr(c.Value)))
+            Assert.Equal("200", CStr(o(2, 2).Value))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TwoPointRangeDraggedOnTheChartFillsItsTab()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(1))
+            Handle(f, "cms1_ItemClicked", Nothing, New ToolStripItemClickedEventArgs(Jobs.Friendly(Of ToolStripItem)(f, "tsmAddTwoPoint")))
+            Dim hb = Jobs.HB(f)
+            For Each x In {(100, "PictureBox1_MouseDown"), (190, "PictureBox1_MouseUp")}
+                Handle(hb, x.Item2, Nothing, New MouseEventArgs(MouseButtons.Left, 1, CInt(hb.DrawRect.Left + x.Item1 * hb.Xbei), hb.DrawRect.Top + 10, 0))
+            Next
+            ' Start, end and heating time (minutes), start and end temperature of CH1.
+            Assert.Equal({"CH1", "1.7", "3.2", "1.5", "157.4", "213.5"}, Cells(Jobs.Friendly(Of DataGridView)(f, "dgvTwoPoint"), 0).Take(6))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataTabListsTheSamplesAndExportsThemAsCsv()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(0.5))
+            Dim g = Jobs.Friendly(Of DataGridView)(f, "dgvData")
+            Assert.Equal(Jobs.HB(f).CurrFileInfo.PointNum, g.Rows.Count)
+            Assert.Equal({"2024-05-06 09:00:01", "26.6", "28.6", "2.0"}, Cells(g, 2))
+            Dim fn = Path.Combine(Jobs.Dir, "export.csv")
+            Jobs.HB(f).SaveToCSV(fn, 1)
+            Assert.Equal("2024-05-06,09:00:01,26.6,28.6", File.ReadAllLines(fn)(2))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TimeUnitReformatsTheAnalysisTimes()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(1, Recipe()))
+            Handle(f, "tsmTimeUnit_DropDownItemClicked", Nothing, New ToolStripItemClickedEventArgs(Jobs.Friendly(Of ToolStripItem)(f, "tsmSecond")))
+            Assert.Equal("90", CStr(Jobs.Friendly(Of DataGridView)(f, "dgvFenxi")(1, 0).Value))
+            Assert.Equal(TimeUnit.Second, MyDataBase.SelectAll(Of Config)()(0).CurrTimeUnit)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PwiColumnsAndWarningColourFollowTheLimits()
+        Using f = Jobs.StartMain()
+            f.OpenDataFile(Dat(1, Recipe()))
+            Jobs.Friendly(Of ToolStripMenuItem)(f, "tsmPWI").PerformClick()
+            Dim yj = Jobs.Friendly(Of CheckBox)(f, "cbxYuJing")
+            yj.Focus()
+            yj.Checked = True
+            Dim g = Jobs.Friendly(Of DataGridView)(f, "dgvFenxi")
+            ' Peak 245 and 250 °C against 235-245 °C: 100 % (green) and 200 % (red, yellow cell).
+            Assert.Equal({"245", "100%", "250", "200%"}, {g(7, 0), g(8, 0), g(7, 1), g(8, 1)}.Select(Function(c) CStr(c.Value)))
+            Assert.Equal({Color.Green, Color.Red}, {g(8, 0).Style.ForeColor, g(8, 1).Style.ForeColor})
+            Assert.Equal({Color.Empty, Color.Yellow}, {g(7, 0).Style.BackColor, g(7, 1).Style.BackColor})
             f.Close()
         End Using
     End Sub
