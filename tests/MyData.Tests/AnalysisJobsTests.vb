@@ -27,7 +27,7 @@ Public Class AnalysisJobsTests
         For Each l In c : For i = 0 To n - 1 : b.WriteShort(CShort(l(i) * 10)) : Next : Next
         Dim d As New DataFile With {.CurrTech = tech, .CurrOven = oven, .Data = New Model.FileInfo With {
             .Temp = b.ToArray, .Length = n, .ChannelNum = 2, .Inteval = CDec(dt), .StartTm = New Date(2024, 5, 6, 9, 0, 0)}}
-        Dim fn = Path.Combine(Path.GetTempPath(), "reflow" & Guid.NewGuid().ToString("N") & ".dat")
+        Dim fn = Path.Combine(Jobs.Dir, "reflow" & Guid.NewGuid().ToString("N") & ".dat")
         File.WriteAllText(fn, XmlDataBase.XmlSerializer(d))
         Return fn
     End Function
