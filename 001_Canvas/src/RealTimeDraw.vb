@@ -566,7 +566,7 @@ Public Class RealTimeDraw
         '绘制刻度
         g.DrawImage(ruleImg, Point.Empty)
         '开始绘制温度图
-        g.TranslateTransform(50, pic.Height - 30 + FirstMinTempDisplay)
+        g.TranslateTransform(50, pic.Height - 30 + FirstMinTempDisplay * ScaleRate)
         g.ScaleTransform(1, -1)
 
         For i = 0 To datas.Count - 1
