@@ -52,7 +52,11 @@ Public Module Program
         port = New FileStream(args(0), FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
         Dim rx As New List(Of Byte), buf(4095) As Byte
         Do
-            Dim n = port.Read(buf, 0, buf.Length)
+            Dim n = 0
+            Try
+                n = port.Read(buf, 0, buf.Length)
+            Catch ex As IOException ' socat has gone: the pair is closed
+            End Try
             If n <= 0 Then Exit Do
             rx.AddRange(buf.Take(n))
             Do

@@ -4,7 +4,7 @@ Imports MyData
 Public Class HelperTests
 
     ''' <summary>Transport stand-in: records each request and answers it from Replies in 2-byte pieces.</summary>
-    Private Class FakeLink
+    Friend Class FakeLink
         Implements IHelper
         Public Sent As New List(Of Byte())
         Public Replies As New Dictionary(Of Byte, Byte())
@@ -33,7 +33,7 @@ Public Class HelperTests
     End Class
 
     ''' <summary>Reply frame: AA, RW, CMD, three-byte payload length, payload, 55.</summary>
-    Private Shared Function Frame(cmd As Byte, ParamArray p() As Byte) As Byte()
+    Friend Shared Function Frame(cmd As Byte, ParamArray p() As Byte) As Byte()
         Return New Byte() {&HAA, &H52, cmd, 0, CByte(p.Length >> 8), CByte(p.Length And 255)}.Concat(p).Concat({CByte(&H55)}).ToArray()
     End Function
 

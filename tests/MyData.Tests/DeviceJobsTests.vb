@@ -1,0 +1,85 @@
+Imports System.Threading
+Imports MyData
+
+' Device jobs (Device ▸ Setup, Download's Clear, Real-time) through Helper as the device windows
+' call it, against HelperTests' FakeLink; writes are checked as the frames they put on the link.
+Public Class DeviceJobsTests
+    Private ReadOnly link As New HelperTests.FakeLink, h As New Helper, got As New AutoResetEvent(False)
+
+    Private Sub WaitFor(kind As pubdef.DataType)
+        AddHandler h.DataChange, Sub(e, o) If e = kind Then got.Set()
+        h.CurrHelper = link
+    End Sub
+
+    <Fact>
+    Public Sub IntervalWrite_IsFollowedByTheClearThatClosesTheDialog()
+        link.Replies(1) = HelperTests.Frame(1, 0, 7, &HD0) ' 2000 ms
+        link.Replies(4) = HelperTests.Frame(4)
+        h.CurrHelper = link
+        frmmodule.ModbusHlp = h
+        Using f As New frmSetInterval
+            f.Show()
+            h.RWInterval(pubdef.RW.Write, 2D)
+            Dim t0 = Now
+            While f.DialogResult <> DialogResult.OK AndAlso (Now - t0).TotalSeconds < 5
+                Application.DoEvents()
+            End While
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+        Assert.Equal(New Byte() {&HAA, &H58, 1, 0, 7, &HD0, &H55}, link.Sent(0))
+        Assert.Equal(New Byte() {&HAA, &H58, 4, 0, 0, 0, &H55}, link.Sent(1))
+        Assert.Equal(2D, h.Interval)
+    End Sub
+
+    <Fact>
+    Public Sub StartMode_TemperatureThenMode()
+        link.Replies(11) = HelperTests.Frame(11, 4, &HB0)
+        link.Replies(9) = HelperTests.Frame(9, 2)
+        WaitFor(pubdef.DataType.StartTypeChange)
+        h.RWTempStart(pubdef.RW.Write, 120D)
+        h.RWStartType(pubdef.RW.Write, 2)
+        Assert.True(got.WaitOne(5000))
+        Assert.Equal(New Byte() {&HAA, &H58, 11, 4, &HB0, 0, &H55}, link.Sent(0))
+        Assert.Equal(New Byte() {&HAA, &H58, 9, 2, 0, 0, &H55}, link.Sent(1))
+        Assert.Equal(2, h.StartType)
+    End Sub
+
+    <Fact>
+    Public Sub ClockWrite_DateThenTime()
+        link.Replies(5) = HelperTests.Frame(5, &H25, &H12, &H15)
+        link.Replies(6) = HelperTests.Frame(6, &H20, &H43, &H10)
+        WaitFor(pubdef.DataType.TimeChange)
+        h.RWDate(pubdef.RW.Write, 25, 12, 15)
+        h.RWTime(pubdef.RW.Write, 20, 43, 10)
+        Assert.True(got.WaitOne(5000))
+        Assert.Equal(New Byte() {&HAA, &H58, 5, &H25, &H12, &H15, &H55}, link.Sent(0))
+        Assert.Equal(New Byte() {&HAA, &H58, 6, &H20, &H43, &H10, &H55}, link.Sent(1))
+        Assert.Equal(New Date(2025, 12, 15, 20, 43, 10), h.CurrTime)
+    End Sub
+
+    <Fact>
+    Public Sub Clear_RereadsTheEmptiedList()
+        link.Replies(2) = HelperTests.Frame(2, 0, 0, 3, &H24, 1, 2, 3, 4, 5)
+        WaitFor(pubdef.DataType.FileChange)
+        h.RefreshFileList()
+        Assert.True(got.WaitOne(5000))
+        Assert.Equal(1, h.FileInfo.Count)
+        link.Replies(2) = HelperTests.Frame(2)
+        link.Replies(4) = HelperTests.Frame(4)
+        h.ClearFile()
+        Assert.True(got.WaitOne(5000))
+        Assert.Equal(New Byte() {&HAA, &H58, 4, 0, 0, 0, &H55}, link.Sent(1))
+        Assert.Empty(h.FileInfo)
+    End Sub
+
+    <Fact>
+    Public Sub RealTimeReadings_WithANoSensorChannel()
+        link.Replies(7) = HelperTests.Frame(7, 0, &HFA, &HFC, &H18, 2, &H9A) ' 25.0, -100.0, 66.6
+        WaitFor(pubdef.DataType.TempUpdate)
+        h.ReadAllTemp()
+        Assert.True(got.WaitOne(5000))
+        Assert.Equal(25D, h.ChannelTemp(0))
+        Assert.True(h.ChannelTemp(1) < -45)
+        Assert.Equal(66.6D, h.ChannelTemp(2))
+    End Sub
+End Class
