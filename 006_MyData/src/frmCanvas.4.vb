@@ -264,6 +264,9 @@ Partial Public Class frmCanvas
         ' when no file is loaded.
         If CheckPrint() = False Then Exit Sub
         If HB.CurrFileInfo.FileName Is Nothing Then Exit Sub
+        ' Mono's preview leaves its own controller on PDocument, and Mono's PrintDialog wraps
+        ' whatever controller it finds, so each print starts from a standard one.
+        PDocument.PrintController = New Printing.StandardPrintController
         PDialog.Document = PDocument
         If PDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             pr.init()
@@ -320,11 +323,17 @@ Partial Public Class frmCanvas
             If sizeA4 Is Nothing OrElse sizeA4.Kind <> Printing.PaperKind.A4 Then sizeA4 = New Printing.PaperSize("A4", 724, 1024)
             setting.PaperSize = sizeA4
             setting.Landscape = True
+            ' Mono's preview draws the paper upright whatever Landscape says; a paper named the other
+            ' way round gives the same printed page and a whole preview.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then setting.PaperSize = New Printing.PaperSize(sizeA4.PaperName, sizeA4.Height, sizeA4.Width) : setting.Landscape = False
             setting.Margins.Top = 50
             setting.Margins.Left = 50
             setting.Margins.Right = 50
             setting.Margins.Bottom = 50
             PDocument.DefaultPageSettings = setting
+            ' Mono's preview control puts its preview controller on only when it finds no status
+            ' dialog controller, which an earlier print leaves behind.
+            PDocument.PrintController = New Printing.StandardPrintController
             pdlog.PPC1.Document = PDocument
             Try
                 pdlog.ShowDialog()

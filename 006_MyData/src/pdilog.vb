@@ -20,6 +20,8 @@ Public Class pdilog
             If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 PPC1.Document.PrinterSettings = PrintDialog1.PrinterSettings
             End If
+            ' The preview left its preview controller on the document; this prints to paper.
+            PPC1.Document.PrintController = New Printing.StandardPrintController
             PPC1.Document.Print()
         Catch ex As Exception
 

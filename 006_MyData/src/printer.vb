@@ -38,6 +38,11 @@ Public Class printer
         gr = e.Graphics
         gr.Clear(Color.White)
         gr.SmoothingMode = Drawing2D.SmoothingMode.None
+        ' Mono's printer page puts lines in hundredths of an inch but text as if they were points,
+        ' 100/72 too far out. Drawn in points and scaled to hundredths, both stand where they should.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not form.PDocument.PrintController.IsPreview Then
+            gr.PageUnit = GraphicsUnit.Point : gr.ScaleTransform(0.72F, 0.72F)
+        End If
         pRect = e.MarginBounds
         ' The lower band holds at most 9 table lines (data rows plus one) plus the header, which
         ' is 70 px with RptTech and 50 px without. For example, a 727 px page with 5 rows gives
@@ -579,11 +584,12 @@ below:
 
         End If
         ' Moves the origin so the canvas drawn from (0, 0) lands in rect_c.
+        Dim pageTransform = gr.Transform
         gr.TranslateTransform(rect_c.X, rect_c.Y)
         frmCanvas.Ins.HB.ReSizeCanvas(rect_c.Size, gr, Color.White)
 
-        ' Reset so later drawing in page coordinates is neither offset nor clipped.
-        gr.ResetTransform()
+        ' Back to the page's transform so later drawing in page coordinates is neither offset nor clipped.
+        gr.Transform = pageTransform
         gr.ResetClip()
         If drawLZ Then
             PrintLuZhi(New Point(rect_c.X + 10, rect_c.Bottom))
