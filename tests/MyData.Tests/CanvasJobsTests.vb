@@ -9,7 +9,7 @@ Imports XMLDB
 
 ' Jobs of the Settings menu and the canvas mouse operations, run through the forms' own code.
 Public Class CanvasJobsTests
-    Private Shared Function Friendly(Of T)(o As Object, name As String) As T
+    Friend Shared Function Friendly(Of T)(o As Object, name As String) As T
         Return CType(o.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o), T)
     End Function
 

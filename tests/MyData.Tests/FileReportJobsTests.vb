@@ -8,7 +8,7 @@ Imports XMLDB
 Public Class FileReportJobsTests
     Private Shared ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "FileJobs" & Guid.NewGuid().ToString("N"))
 
-    Private Shared Function Csv(channels As Integer) As String
+    Friend Shared Function Csv(channels As Integer) As String
         Dim fn = Path.Combine(Dir, channels & ".csv")
         File.WriteAllText(fn, String.Concat(Enumerable.Range(0, 60).Select(Function(i) $"2024-05-06,09:{i \ 60:00}:{i Mod 60:00}" &
             String.Concat(Enumerable.Range(0, channels).Select(Function(c) "," & (25 + 3 * i - c))) & vbCrLf)))
@@ -16,7 +16,7 @@ Public Class FileReportJobsTests
     End Function
 
     ' Sub main's start on an empty DATA folder: no oven, recipe or channel rows stored.
-    Private Shared Function StartMain(Optional logo As String = Nothing) As frmCanvas
+    Friend Shared Function StartMain(Optional logo As String = Nothing) As frmCanvas
         Directory.CreateDirectory(Dir)
         MyDataBase.DATAPATH = Path.Combine(Dir, "DATA" & Guid.NewGuid().ToString("N"))
         frmmodule.ModbusHlp = New Helper
@@ -31,7 +31,7 @@ Public Class FileReportJobsTests
     Private Shared Function Friendly(Of T)(f As frmCanvas, name As String) As T
         Return CType(GetType(frmCanvas).GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), T)
     End Function
-    Private Shared Function HB(f As frmCanvas) As MyCanvas
+    Friend Shared Function HB(f As frmCanvas) As MyCanvas
         Return Friendly(Of MyCanvas)(f, "HB")
     End Function
 

@@ -1,0 +1,183 @@
+Imports System.Reflection
+Imports Model
+Imports MyData
+Imports XMLDB
+
+' Jobs of printing, the exports, the report settings and the Help menu, run through the forms' own code.
+Public Class PrintJobsTests
+    Private Shared ReadOnly Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "PrintJobs" & Guid.NewGuid().ToString("N"))).FullName
+
+    Private Shared Function Member(Of T)(o As Object, name As String) As T
+        Return CanvasJobsTests.Friendly(Of T)(o, name)
+    End Function
+
+    ' Runs act while a timer answers every modal dialog it opens (message boxes are closed).
+    Private Shared Sub Answering(act As Action, Optional answer As Action(Of Form) = Nothing)
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                                       If answer Is Nothing Then d.Close() Else answer(d)
+                                   Next
+                               End Sub
+            t.Start()
+            act()
+            t.Stop()
+        End Using
+    End Sub
+
+    Private Shared Function Report(f As frmCanvas) As Bitmap
+        Dim p As New printer(f)
+        p.init()
+        Dim fn = Path.Combine(Dir, Guid.NewGuid().ToString("N") & ".png")
+        p.PrintTobmp(fn)
+        Return New Bitmap(New MemoryStream(File.ReadAllBytes(fn)))
+    End Function
+
+    Private Shared Function Dark(b As Bitmap, x As Integer, y As Integer) As Boolean
+        Return b.GetPixel(x, y).GetBrightness() < 0.5
+    End Function
+
+    <Fact>
+    Public Sub PrintAfterPreviewGoesToThePrinter()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            Dim doc = Member(Of Printing.PrintDocument)(f, "PDocument")
+            Dim pr = CType(GetType(frmCanvas).GetField("pr", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), printer)
+            Using p As New pdilog(pr)
+                Member(Of PrintPreviewControl)(p, "PPC1").Document = doc
+                Answering(Sub()
+                              p.Show()
+                              For i = 1 To 5 : Application.DoEvents() : Next
+                          End Sub)
+                Assert.True(doc.PrintController.IsPreview)
+                ' The preview's Print button, its print dialog cancelled: the page goes to the printer.
+                Answering(Sub() Member(Of ToolStripButton)(p, "ToolStripButton1").PerformClick())
+                Assert.False(doc.PrintController.IsPreview)
+            End Using
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportHoldsTheBlocksTheSwitchesChoose()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            frmmodule.cfg.RptOven = True
+            Dim withOven = Report(f)
+            Dim chartWithOven = FileReportJobsTests.HB(f).DrawRect.Height
+            frmmodule.cfg.RptOven = False : frmmodule.cfg.RptGeneral = False
+            Dim bare = Report(f)
+            ' The chart gives up 85 px for the oven table, whose left border stands below it
+            ' (2 rows of the analysis grid: the band below the chart starts at y 652).
+            Assert.Equal(FileReportJobsTests.HB(f).DrawRect.Height - 85, chartWithOven)
+            Assert.True(Enumerable.Range(588, 52).All(Function(y) Dark(withOven, 62, y)))
+            Assert.False(Enumerable.Range(588, 52).All(Function(y) Dark(bare, 62, y)))
+            ' The analysis block's frame and title fill the band below the chart; without it the band stays empty.
+            Assert.True(Enumerable.Range(653, 120).Any(Function(y) Dark(withOven, 600, y)))
+            Assert.False(Enumerable.Range(653, 120).Any(Function(y) Dark(bare, 600, y)))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PdfAndWordExportsHoldTheReportPicture()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            Dim pdf = Path.Combine(Dir, "r.pdf"), doc = Path.Combine(Dir, "r.doc")
+            Answering(Sub() OutPutHelper.SaveToPdf(pdf, f))
+            Answering(Sub() OutPutHelper.SavetoDoc(doc, f))
+            Assert.Contains("/Subtype/Image", File.ReadAllText(pdf, Text.Encoding.ASCII))
+            Assert.Contains("{\pict\pngblip", File.ReadAllText(doc))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportTitleAndLogoStandInTheReport()
+        Dim img = Path.Combine(Path.GetDirectoryName(GetType(frmCanvas).Assembly.Location), "img")
+        Directory.CreateDirectory(img)
+        Using b As New Bitmap(20, 10)
+            Using g = Graphics.FromImage(b) : g.Clear(Color.Magenta) : End Using
+            b.Save(Path.Combine(img, "logoM.png"), Imaging.ImageFormat.Png)
+        End Using
+        Using f = FileReportJobsTests.StartMain("logoM.png")
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            Dim before = Report(f)
+            Answering(Sub() Member(Of ToolStripMenuItem)(f, "报表名称ToolStripMenuItem").PerformClick(),
+                      Sub(d)
+                          Member(Of TextBox)(d, "TextBox1").Text = "ACME Reflow Ltd"
+                          Member(Of Button)(d, "OK_Button").PerformClick()
+                      End Sub)
+            Assert.Equal("ACME Reflow Ltd", MyDataBase.SelectAll(Of Config)()(0).Title)
+            Dim after = Report(f)
+            ' The company cell is the third quarter of the 25 px header line.
+            Assert.True(Enumerable.Range(585, 260).Any(Function(x) Enumerable.Range(52, 22).Any(Function(y) before.GetPixel(x, y) <> after.GetPixel(x, y))))
+            ' The logo box is in the details column, the right quarter.
+            Assert.True(Enumerable.Range(852, 265).Any(Function(x) Enumerable.Range(75, 550).Any(Function(y) after.GetPixel(x, y).ToArgb = Color.Magenta.ToArgb)))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecipeIsCreatedEditedAndSaved()
+        Using f = FileReportJobsTests.StartMain(), t As New frmTech
+            t.Show()
+            Application.DoEvents()
+            Answering(Sub() Member(Of Button)(t, "btnCreate").PerformClick(),
+                      Sub(d)
+                          If TypeOf d IsNot frmEditName Then d.Close() : Return
+                          Member(Of TextBox)(d, "TextBox1").Text = "Lead-free"
+                          Member(Of Button)(d, "OK_Button").PerformClick()
+                      End Sub)
+            Assert.Equal("Lead-free", MyDataBase.SelectAll(Of Tech)().Single().Name)
+            ' The third default step is the peak temperature; its lower limit is edited and saved.
+            Member(Of ListView)(t, "lvtech").Items(2).Selected = True
+            Application.DoEvents()
+            Member(Of TextBox)(t, "txtTempFrom").Text = "235"
+            Answering(Sub() Member(Of Button)(t, "OK_Button").PerformClick())
+            Dim saved = MyDataBase.SelectAll(Of Tech)().Single()
+            Assert.Equal(TechStyle.峰值温度, saved.Items(2).Style)
+            Assert.Equal(235D, saved.Items(2).TempFrom)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SystemSettingsAreKeptInConfig()
+        Using f = FileReportJobsTests.StartMain(), c As New frmConfig
+            c.Show()
+            Application.DoEvents()
+            Member(Of ComboBox)(c, "cbxTimeUnit").SelectedIndex = frmmodule.TimeUnit.HHMMSS
+            Member(Of CheckBox)(c, "chkPWI").Checked = True
+            Member(Of CheckBox)(c, "chkYuJing").Checked = True
+            Member(Of Button)(c, "OK_Button").PerformClick()
+            Dim kept = MyDataBase.SelectAll(Of Config)()(0)
+            Assert.Equal(frmmodule.TimeUnit.HHMMSS, kept.CurrTimeUnit)
+            Assert.True(kept.PWI And kept.YuJing)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationRefusesAMadeUpKey()
+        Dim reg = Path.Combine(Path.GetDirectoryName(GetType(RegForm).Assembly.Location), "reg.dat")
+        File.WriteAllText(reg, New String("A"c, 256) & New String("B"c, 32) & "SN-12345678")
+        Try
+            Using r As New RegForm
+                r.Show()
+                Assert.False(frmmodule.Reged)
+            End Using
+        Finally
+            File.Delete(reg)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AboutBoxShowsTheAssemblyTitle()
+        Dim title = GetType(frmAbout).Assembly.GetCustomAttribute(Of AssemblyTitleAttribute)().Title
+        Using a As New frmAbout
+            a.Show()
+            Assert.Equal(title, Member(Of Label)(a, "LabelProductName").Text)
+        End Using
+    End Sub
+End Class
