@@ -111,6 +111,8 @@ Partial Public Class frmCanvas
     ''' <remarks></remarks>
     Private Sub cms1_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cms1.ItemClicked, tsmTwoPoint.DropDownItemClicked, tsmHLine.DropDownItemClicked, tsmVLine.DropDownItemClicked, tsmEditLine.DropDownItemClicked
         If HB.CurrFileInfo.FileName Is Nothing Then Exit Sub
+        ' The cut items switch the mode themselves once the cut is confirmed (tdmDelLeft_Click).
+        If e.ClickedItem Is tsmDelLeft OrElse e.ClickedItem Is tsmDelRight Then Exit Sub
         ' Items without a Tag are ignored. A numeric Tag is converted to an MO mode. A non-numeric
         ' Tag only triggers a redraw.
         If e.ClickedItem.Tag IsNot Nothing Then
