@@ -38,11 +38,11 @@ Public Class ChartJobsTests
         Return Member(Of MyCanvas)(f, "HB")
     End Function
 
-    ' A menu item clicked: a cms1 item raises cms1.ItemClicked, a submenu item its owner's
-    ' DropDownItemClicked (both cms1_ItemClicked), then the item's own Click.
+    ' A menu item clicked: a cms1 item raises cms1.ItemClicked, then its Click; a submenu item's
+    ' PerformClick raises its owner's DropDownItemClicked, then its Click, as a mouse click does.
     Private Shared Sub Pick(f As frmCanvas, item As String)
         Dim it = Member(Of ToolStripItem)(f, item)
-        Run(f, "cms1_ItemClicked", it.Owner, New ToolStripItemClickedEventArgs(it))
+        If it.OwnerItem Is Nothing Then Run(f, "cms1_ItemClicked", it.Owner, New ToolStripItemClickedEventArgs(it))
         it.PerformClick()
     End Sub
 
