@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Model
 Imports Canvas
 Imports MyData
@@ -41,10 +40,6 @@ Public Class AnalysisJobsTests
         t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
         Return t
     End Function
-
-    Private Shared Sub Handle(o As Object, name As String, ParamArray args() As Object)
-        o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, args)
-    End Sub
 
     Private Shared Function Cells(g As DataGridView, r As Integer) As String()
         Return Enumerable.Range(0, g.ColumnCount).Select(Function(c) CStr(g.Rows(r).Cells(c).Value)).ToArray
@@ -134,10 +129,10 @@ Public Class AnalysisJobsTests
     Public Sub TwoPointRangeDraggedOnTheChartFillsItsTab()
         Using f = Jobs.StartMain()
             f.OpenDataFile(Dat(1))
-            Handle(f, "cms1_ItemClicked", Nothing, New ToolStripItemClickedEventArgs(Jobs.Friendly(Of ToolStripItem)(f, "tsmAddTwoPoint")))
+            CanvasJobsTests.Run(f, "cms1_ItemClicked", Nothing, New ToolStripItemClickedEventArgs(Jobs.Friendly(Of ToolStripItem)(f, "tsmAddTwoPoint")))
             Dim hb = Jobs.HB(f)
             For Each x In {(100, "PictureBox1_MouseDown"), (190, "PictureBox1_MouseUp")}
-                Handle(hb, x.Item2, Nothing, New MouseEventArgs(MouseButtons.Left, 1, CInt(hb.DrawRect.Left + x.Item1 * hb.Xbei), hb.DrawRect.Top + 10, 0))
+                CanvasJobsTests.Run(hb, x.Item2, Nothing, New MouseEventArgs(MouseButtons.Left, 1, CInt(hb.DrawRect.Left + x.Item1 * hb.Xbei), hb.DrawRect.Top + 10, 0))
             Next
             ' Start, end and heating time (minutes), start and end temperature of CH1.
             Assert.Equal({"CH1", "1.7", "3.2", "1.5", "157.4", "213.5"}, Cells(Jobs.Friendly(Of DataGridView)(f, "dgvTwoPoint"), 0).Take(6))
@@ -163,7 +158,7 @@ Public Class AnalysisJobsTests
     Public Sub TimeUnitReformatsTheAnalysisTimes()
         Using f = Jobs.StartMain()
             f.OpenDataFile(Dat(1, Recipe()))
-            Handle(f, "tsmTimeUnit_DropDownItemClicked", Nothing, New ToolStripItemClickedEventArgs(Jobs.Friendly(Of ToolStripItem)(f, "tsmSecond")))
+            CanvasJobsTests.Run(f, "tsmTimeUnit_DropDownItemClicked", Nothing, New ToolStripItemClickedEventArgs(Jobs.Friendly(Of ToolStripItem)(f, "tsmSecond")))
             Assert.Equal("90", CStr(Jobs.Friendly(Of DataGridView)(f, "dgvFenxi")(1, 0).Value))
             Assert.Equal(TimeUnit.Second, MyDataBase.SelectAll(Of Config)()(0).CurrTimeUnit)
             f.Close()

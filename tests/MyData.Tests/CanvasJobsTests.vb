@@ -12,6 +12,10 @@ Public Class CanvasJobsTests
     Friend Shared Function Friendly(Of T)(o As Object, name As String) As T
         Return CType(o.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o), T)
     End Function
+    ' Runs a handler or other non-public method as the program's events call it.
+    Friend Shared Sub Run(o As Object, name As String, ParamArray args() As Object)
+        o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, args)
+    End Sub
 
     Private Shared Function Canvas(ParamArray ys() As Single) As MyCanvas
         Dim hb As New MyCanvas
@@ -23,13 +27,7 @@ Public Class CanvasJobsTests
 
     <Fact>
     Public Sub FreshDataFolderGetsVisibleChannelsThatTheChannelDialogEdits()
-        MyDataBase.DATAPATH = Path.Combine(Path.GetTempPath(), "CanvasJobs" & Guid.NewGuid().ToString("N"))
-        frmmodule.ModbusHlp = New Helper
-        frmmodule.cfg = New Config()
-        MyDataBase.Insert(Of Config)(frmmodule.cfg)
-        Using f As New frmCanvas
-            f.Show()
-            Application.DoEvents()
+        Using f = FileReportJobsTests.StartMain()
             Assert.Equal(255, Friendly(Of MyCanvas)(f, "HB").CurrChannel(0).color.A)
             Assert.Equal(24, MyDataBase.SelectAll(Of ChannelSet)().Count)
             Using dlg As New frmChannel

@@ -1,26 +1,18 @@
-Imports System.Reflection
 Imports Model
 Imports Model.pub
 Imports Canvas
 Imports MyData
 Imports XMLDB
+Imports MyDataTests.CanvasJobsTests
 
 ' The chart's right-click jobs, run as the program joins them: the main window's menu handlers,
 ' the canvas's mouse handlers with synthetic mouse events, and the dialogs they open answered as a
 ' user would.
 Public Class ChartJobsTests
-    Private Const Any = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
-
     ' Sub main's start with a CSV open: four channels 1 s apart, channel c at sample i reads
     ' min(30 + 2 i, 150) - 10 c, so each climbs 2 ℃/s up to sample 60, then stays flat.
     Private Shared Function Start() As frmCanvas
-        MyDataBase.DATAPATH = Path.Combine(Path.GetTempPath(), "ChartJobs" & Guid.NewGuid().ToString("N"))
-        frmmodule.ModbusHlp = New Helper
-        frmmodule.cfg = New Config()
-        MyDataBase.Insert(Of Config)(frmmodule.cfg)
-        Dim f As New frmCanvas
-        f.Show()
-        Application.DoEvents()
+        Dim f = FileReportJobsTests.StartMain()
         Dim fn = Path.Combine(MyDataBase.DATAPATH, "p.csv")
         File.WriteAllText(fn, String.Concat(Enumerable.Range(0, 101).Select(Function(i) $"2024-03-01,10:{i \ 60:00}:{i Mod 60:00}" &
             String.Concat(Enumerable.Range(0, 4).Select(Function(c) "," & (Math.Min(30 + 2 * i, 150) - 10 * c))) & vbCrLf)))
@@ -28,20 +20,10 @@ Public Class ChartJobsTests
         Return f
     End Function
 
-    Private Shared Function Member(Of T)(o As Object, name As String) As T
-        Return CType(o.GetType().GetProperty(name, Any).GetValue(o), T)
-    End Function
-    Private Shared Sub Run(o As Object, name As String, ParamArray args() As Object)
-        o.GetType().GetMethod(name, Any).Invoke(o, args)
-    End Sub
-    Private Shared Function HB(f As frmCanvas) As MyCanvas
-        Return Member(Of MyCanvas)(f, "HB")
-    End Function
-
     ' A menu item clicked: a cms1 item raises cms1.ItemClicked, then its Click; a submenu item's
     ' PerformClick raises its owner's DropDownItemClicked, then its Click, as a mouse click does.
     Private Shared Sub Pick(f As frmCanvas, item As String)
-        Dim it = Member(Of ToolStripItem)(f, item)
+        Dim it = Friendly(Of ToolStripItem)(f, item)
         If it.OwnerItem Is Nothing Then Run(f, "cms1_ItemClicked", it.Owner, New ToolStripItemClickedEventArgs(it))
         it.PerformClick()
     End Sub
@@ -67,7 +49,7 @@ Public Class ChartJobsTests
     Private Shared Sub OnDialog(answer As Action(Of Form))
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
-                               Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal)
+                               Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
                                If d Is Nothing Then Exit Sub
                                t.Dispose()
                                answer(d)
@@ -81,7 +63,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub ZoomToARectangleAndBackThenPanWithTheMiddleButton()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             Dim whole = hb.CRect
             Pick(f, "tsmZoom")
             Drag(hb, MouseButtons.Left, Px(hb, 20, 120), Px(hb, 30, 100), Px(hb, 40, 60))
@@ -99,7 +81,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub CutAnsweredNoLeavesTheCurvesWholeAndYesCuts()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             f.OnHotKey(Keys.F2)
             Dim before = hb.MouseOperate
             Dim at = Px(hb, 20, 100)
@@ -119,7 +101,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub RateBetweenTwoTemperaturesListsEachCurve()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             Dim rows As DataGridViewRow() = Nothing
             OnDialog(Sub(d)
                          rows = CType(d.Controls.Find("DataGridView1", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow).ToArray
@@ -137,7 +119,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub LabelsAreAddedAndDeleted()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             For Each item In {"tsmWenDuLable", "tsmTimeLabel", "tsmXieLuLabel", "tsmTextLabel"}
                 If item = "tsmTextLabel" Then OnDialog(Sub(d)
                                                            d.Controls.Find("txtInput", True)(0).Text = "peak"
@@ -164,12 +146,12 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub TwoPointRangeIsAddedAndEditedInItsDialog()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             Pick(f, "tsmAddTwoPoint")
             Drag(hb, MouseButtons.Left, Px(hb, 10, 100), Px(hb, 20, 100), Px(hb, 30, 100))
             Dim tp = hb.LstTwoPoint.Single
             Assert.Equal({10, 30}, {tp.StartX, tp.EndX})
-            Assert.Equal(4, Member(Of DataGridView)(f, "dgvTwoPoint").Rows.Count)
+            Assert.Equal(4, Friendly(Of DataGridView)(f, "dgvTwoPoint").Rows.Count)
             OnDialog(Sub(d)
                          d.Controls.Find("txtEnd", True)(0).Text = "40"
                          Press(d, "btnSave")
@@ -183,7 +165,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub GuideLinesAreAddedWhereClicked()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             Pick(f, "tsmAddHLine")
             Drag(hb, MouseButtons.Left, Px(hb, 50, 120), Px(hb, 50, 120))
             Pick(f, "tsmAddVLine")
@@ -199,7 +181,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub ZoneOverlayIsDraggedAndPlacedByAStartTemperature()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             ' An oven with zones made current, as frmOven's button does.
             hb.CurrOven = New Oven With {.Name = "Z", .Speed = 60, .Zone = New List(Of ZoneInfo) From {New ZoneInfo(30, 100), New ZoneInfo(30, 150)}}
             Pick(f, "tsmMoveZoneline")
@@ -221,7 +203,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub CrossHairShowsTheValuesUnderTheMouse()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             Pick(f, "tsmVecLine")
             Hover(hb, Px(hb, 10, 100))
             Assert.Equal({"■ 50℃", "■ 40℃", "■ 30℃", "■ 20℃", "▲ 30℃"}, hb.GetInfos(hb.LocInfo).Select(Function(g) g.str))
@@ -232,8 +214,8 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub CurveEditMovesAndStraightensPointsShiftsAllAndEnds()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
-            Dim editMenu = Member(Of ToolStripItem)(f, "tsmEditLine"), title = f.Text
+            Dim hb = FileReportJobsTests.HB(f)
+            Dim editMenu = Friendly(Of ToolStripItem)(f, "tsmEditLine"), title = f.Text
             Run(f, "ProcessCmdKey", New Message, Keys.F2)
             Assert.True(editMenu.Available)
             Pick(f, "tsmEdit")
@@ -250,9 +232,9 @@ Public Class ChartJobsTests
                          CType(d.Controls.Find("NumericUpDown1", True)(0), NumericUpDown).Value = 5
                          Press(d, "OK_Button")
                      End Sub)
-            Member(Of ToolStripItem)(f, "tsmTiaoZhen").PerformClick()
+            Friendly(Of ToolStripItem)(f, "tsmTiaoZhen").PerformClick()
             Assert.Equal({55.0F, 45, 35, 25}, hb.Lines.Select(Function(l) l.Line(10).Y))
-            Member(Of ToolStripItem)(f, "tsmExitEditMode").PerformClick()
+            Friendly(Of ToolStripItem)(f, "tsmExitEditMode").PerformClick()
             Assert.Equal({CInt(CanvasModule.OpareteModule.正常), CInt(MO.DragRect)}, {CInt(hb.OM), CInt(hb.MouseOperate)})
             Assert.Equal(title, f.Text)
             Run(f, "ProcessCmdKey", New Message, Keys.F2)
@@ -265,7 +247,7 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub TestStartTimeRewritesTheCsv()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             OnDialog(Sub(d)
                          CType(d.Controls.Find("dtp1", True)(0), DateTimePicker).Value = New Date(2025, 1, 2)
                          CType(d.Controls.Find("dtp2", True)(0), DateTimePicker).Value = New Date(2025, 1, 2, 8, 30, 0)
@@ -280,12 +262,12 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub LegendBoxHidesACurveAndItsLabelMakesItBold()
         Using f = Start()
-            Dim hb = ChartJobsTests.HB(f)
+            Dim hb = FileReportJobsTests.HB(f)
             hb.pnChannel.Controls.OfType(Of CheckBox).First(Function(c) CInt(c.Tag) = 1).Checked = False
             Assert.False(hb.Lines(1).Display)
-            Assert.False(Member(Of PictureBox)(f, "picLogo").Controls("box2").Enabled)
+            Assert.False(Friendly(Of PictureBox)(f, "picLogo").Controls("box2").Enabled)
             ' Time, three shown channels, spread.
-            Assert.Equal(5, Member(Of DataGridView)(f, "dgvData").ColumnCount)
+            Assert.Equal(5, Friendly(Of DataGridView)(f, "dgvData").ColumnCount)
             Run(hb, "lbl_Click", hb.pnChannel.Controls.OfType(Of Label).First, EventArgs.Empty)
             Assert.Equal(2.5, hb.Lines(0).PenWidth)
             f.Close()

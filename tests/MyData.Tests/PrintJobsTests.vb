@@ -2,14 +2,11 @@ Imports System.Reflection
 Imports Model
 Imports MyData
 Imports XMLDB
+Imports MyDataTests.CanvasJobsTests
 
 ' Jobs of printing, the exports, the report settings and the Help menu, run through the forms' own code.
 Public Class PrintJobsTests
     Private Shared ReadOnly Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "PrintJobs" & Guid.NewGuid().ToString("N"))).FullName
-
-    Private Shared Function Member(Of T)(o As Object, name As String) As T
-        Return CanvasJobsTests.Friendly(Of T)(o, name)
-    End Function
 
     ' Runs act while a timer answers every modal dialog it opens (message boxes are closed).
     Private Shared Sub Answering(act As Action, Optional answer As Action(Of Form) = Nothing)
@@ -41,17 +38,17 @@ Public Class PrintJobsTests
     Public Sub PrintAfterPreviewGoesToThePrinter()
         Using f = FileReportJobsTests.StartMain()
             f.OpenCSVFile(FileReportJobsTests.Csv(2))
-            Dim doc = Member(Of Printing.PrintDocument)(f, "PDocument")
+            Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument")
             Dim pr = CType(GetType(frmCanvas).GetField("pr", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), printer)
             Using p As New pdilog(pr)
-                Member(Of PrintPreviewControl)(p, "PPC1").Document = doc
+                Friendly(Of PrintPreviewControl)(p, "PPC1").Document = doc
                 Answering(Sub()
                               p.Show()
                               For i = 1 To 5 : Application.DoEvents() : Next
                           End Sub)
                 Assert.True(doc.PrintController.IsPreview)
                 ' The preview's Print button, its print dialog cancelled: the page goes to the printer.
-                Answering(Sub() Member(Of ToolStripButton)(p, "ToolStripButton1").PerformClick())
+                Answering(Sub() Friendly(Of ToolStripButton)(p, "ToolStripButton1").PerformClick())
                 Assert.False(doc.PrintController.IsPreview)
             End Using
             f.Close()
@@ -103,10 +100,10 @@ Public Class PrintJobsTests
         Using f = FileReportJobsTests.StartMain("logoM.png")
             f.OpenCSVFile(FileReportJobsTests.Csv(2))
             Dim before = Report(f)
-            Answering(Sub() Member(Of ToolStripMenuItem)(f, "报表名称ToolStripMenuItem").PerformClick(),
+            Answering(Sub() Friendly(Of ToolStripMenuItem)(f, "报表名称ToolStripMenuItem").PerformClick(),
                       Sub(d)
-                          Member(Of TextBox)(d, "TextBox1").Text = "ACME Reflow Ltd"
-                          Member(Of Button)(d, "OK_Button").PerformClick()
+                          Friendly(Of TextBox)(d, "TextBox1").Text = "ACME Reflow Ltd"
+                          Friendly(Of Button)(d, "OK_Button").PerformClick()
                       End Sub)
             Assert.Equal("ACME Reflow Ltd", MyDataBase.SelectAll(Of Config)()(0).Title)
             Dim after = Report(f)
@@ -123,18 +120,18 @@ Public Class PrintJobsTests
         Using f = FileReportJobsTests.StartMain(), t As New frmTech
             t.Show()
             Application.DoEvents()
-            Answering(Sub() Member(Of Button)(t, "btnCreate").PerformClick(),
+            Answering(Sub() Friendly(Of Button)(t, "btnCreate").PerformClick(),
                       Sub(d)
                           If TypeOf d IsNot frmEditName Then d.Close() : Return
-                          Member(Of TextBox)(d, "TextBox1").Text = "Lead-free"
-                          Member(Of Button)(d, "OK_Button").PerformClick()
+                          Friendly(Of TextBox)(d, "TextBox1").Text = "Lead-free"
+                          Friendly(Of Button)(d, "OK_Button").PerformClick()
                       End Sub)
             Assert.Equal("Lead-free", MyDataBase.SelectAll(Of Tech)().Single().Name)
             ' The third default step is the peak temperature; its lower limit is edited and saved.
-            Member(Of ListView)(t, "lvtech").Items(2).Selected = True
+            Friendly(Of ListView)(t, "lvtech").Items(2).Selected = True
             Application.DoEvents()
-            Member(Of TextBox)(t, "txtTempFrom").Text = "235"
-            Answering(Sub() Member(Of Button)(t, "OK_Button").PerformClick())
+            Friendly(Of TextBox)(t, "txtTempFrom").Text = "235"
+            Answering(Sub() Friendly(Of Button)(t, "OK_Button").PerformClick())
             Dim saved = MyDataBase.SelectAll(Of Tech)().Single()
             Assert.Equal(TechStyle.峰值温度, saved.Items(2).Style)
             Assert.Equal(235D, saved.Items(2).TempFrom)
@@ -147,10 +144,10 @@ Public Class PrintJobsTests
         Using f = FileReportJobsTests.StartMain(), c As New frmConfig
             c.Show()
             Application.DoEvents()
-            Member(Of ComboBox)(c, "cbxTimeUnit").SelectedIndex = frmmodule.TimeUnit.HHMMSS
-            Member(Of CheckBox)(c, "chkPWI").Checked = True
-            Member(Of CheckBox)(c, "chkYuJing").Checked = True
-            Member(Of Button)(c, "OK_Button").PerformClick()
+            Friendly(Of ComboBox)(c, "cbxTimeUnit").SelectedIndex = frmmodule.TimeUnit.HHMMSS
+            Friendly(Of CheckBox)(c, "chkPWI").Checked = True
+            Friendly(Of CheckBox)(c, "chkYuJing").Checked = True
+            Friendly(Of Button)(c, "OK_Button").PerformClick()
             Dim kept = MyDataBase.SelectAll(Of Config)()(0)
             Assert.Equal(frmmodule.TimeUnit.HHMMSS, kept.CurrTimeUnit)
             Assert.True(kept.PWI And kept.YuJing)
@@ -177,7 +174,7 @@ Public Class PrintJobsTests
         Dim title = GetType(frmAbout).Assembly.GetCustomAttribute(Of AssemblyTitleAttribute)().Title
         Using a As New frmAbout
             a.Show()
-            Assert.Equal(title, Member(Of Label)(a, "LabelProductName").Text)
+            Assert.Equal(title, Friendly(Of Label)(a, "LabelProductName").Text)
         End Using
     End Sub
 End Class
