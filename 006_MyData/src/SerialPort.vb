@@ -9,7 +9,6 @@ Imports System.Threading
 Public Class SerialPort
     Inherits System.IO.Ports.SerialPort
 
-    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private threshold As Integer = 1
 
     Public Shadows Event DataReceived As SerialDataReceivedEventHandler

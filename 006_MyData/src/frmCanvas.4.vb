@@ -327,7 +327,7 @@ Partial Public Class frmCanvas
             setting.Landscape = True
             ' Mono's preview draws the paper upright whatever Landscape says; a paper named the other
             ' way round gives the same printed page and a whole preview.
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then setting.PaperSize = New Printing.PaperSize(sizeA4.PaperName, sizeA4.Height, sizeA4.Width) : setting.Landscape = False
+            If OnMono Then setting.PaperSize = New Printing.PaperSize(sizeA4.PaperName, sizeA4.Height, sizeA4.Width) : setting.Landscape = False
             setting.Margins.Top = 50
             setting.Margins.Left = 50
             setting.Margins.Right = 50

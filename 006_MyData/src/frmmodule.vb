@@ -23,6 +23,8 @@ Public Module frmmodule
     Public SerialNumber As String
     Public cfg As Config
     Public ModbusHlp As Helper
+    ''' <summary>Running under Mono, whose serial port, printing and preview need their own paths.</summary>
+    Friend ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
     Public Enum TimeUnit
         Second

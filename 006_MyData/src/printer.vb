@@ -40,7 +40,7 @@ Public Class printer
         gr.SmoothingMode = Drawing2D.SmoothingMode.None
         ' Mono's printer page puts lines in hundredths of an inch but text as if they were points,
         ' 100/72 too far out. Drawn in points and scaled to hundredths, both stand where they should.
-        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not form.PDocument.PrintController.IsPreview Then
+        If OnMono AndAlso Not form.PDocument.PrintController.IsPreview Then
             gr.PageUnit = GraphicsUnit.Point : gr.ScaleTransform(0.72F, 0.72F)
         End If
         pRect = e.MarginBounds
