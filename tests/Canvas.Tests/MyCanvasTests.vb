@@ -1,6 +1,9 @@
 Imports Canvas
 Imports Model
 
+' Mono's drawing (libgdiplus with pango) is not safe from several threads at once, so test classes run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class MyCanvasTests
     ' A canvas as frmCanvas holds it: 24 channel slots, DrawRect 550 x 300 px.
     Private Function NewCanvas() As MyCanvas
