@@ -150,6 +150,8 @@ Public Class BaseForm
         ' Everything is drawn to the off-screen bitmap first and copied in one DrawImage, so no
         ' half-drawn frame reaches the screen.
         Dim g As Graphics = Graphics.FromImage(backimg)
+        ' The bitmap is kept from paint to paint: cleared first, so the translucent layers below don't stack up.
+        g.Clear(Color.Transparent)
         g.SmoothingMode = SmoothingMode.HighSpeed
 
         If _BackImage IsNot Nothing Then
