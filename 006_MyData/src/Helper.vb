@@ -315,8 +315,10 @@ Public Class Helper
                 StartType = ms.ReadByte()
                 tp = pubdef.DataType.StartTypeChange
             Case pubdef.CMD.DelayStart
+                obj = ms.ReadThree()
                 tp = pubdef.DataType.DelayStartChange
             Case pubdef.CMD.TempStart
+                obj = ms.ReadShort() / 10D
                 tp = pubdef.DataType.TempStartChange
             Case pubdef.CMD.ReadBettey
                 Dim v As Integer = ms.ReadShort()

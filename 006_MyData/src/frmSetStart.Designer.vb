@@ -54,7 +54,6 @@ Partial Class frmSetStart
         Me.nudDelay.Maximum = New Decimal(New Integer() {999999, 0, 0, 0})
         Me.nudDelay.Name = "nudDelay"
         Me.nudDelay.Size = New System.Drawing.Size(150, 21)
-        Me.nudDelay.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'Label3
         '
@@ -68,7 +67,6 @@ Partial Class frmSetStart
         Me.nudTemp.Maximum = New Decimal(New Integer() {300, 0, 0, 0})
         Me.nudTemp.Name = "nudTemp"
         Me.nudTemp.Size = New System.Drawing.Size(150, 21)
-        Me.nudTemp.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudTemp.Value = New Decimal(New Integer() {50, 0, 0, 0})
         '
         'OK_Button

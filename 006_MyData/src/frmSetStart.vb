@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Writes the logger's start mode (Module1.StartType). The delay (seconds) or the trigger
-''' temperature (℃) is written first, for the mode that uses it, then the mode itself.
+''' temperature (℃) is written first, for the mode that uses it, then the mode itself. Both are
+''' read from the logger when the dialog opens.
 ''' </summary>
 Public Class frmSetStart
 
@@ -17,6 +18,23 @@ Public Class frmSetStart
         Next
         Dim cur As Integer = ModbusHlp.StartType
         cbxStartType.SelectedIndex = If(cur >= 0 AndAlso cur < cbxStartType.Items.Count, cur, 0)
+        AddHandler ModbusHlp.DataChange, AddressOf StartDataChange
+        ModbusHlp.RWDelayStart(pubdef.RW.Read, 0)
+        ModbusHlp.RWTempStart(pubdef.RW.Read, 0)
+    End Sub
+
+    Private Sub frmSetStart_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        RemoveHandler ModbusHlp.DataChange, AddressOf StartDataChange
+    End Sub
+
+    Private Sub StartDataChange(ByVal e As pubdef.DataType, ByVal obj As Object)
+        If e = pubdef.DataType.DelayStartChange OrElse e = pubdef.DataType.TempStartChange Then
+            BeginInvoke(New frmmodule.deDataChange(AddressOf UpdateStart), New Object() {e, obj})
+        End If
+    End Sub
+
+    Private Sub UpdateStart(ByVal e As pubdef.DataType, ByVal obj As Object)
+        If e = pubdef.DataType.DelayStartChange Then nudDelay.Value = CInt(obj) Else nudTemp.Value = CDec(obj)
     End Sub
 
     Private Sub cbxStartType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxStartType.SelectedIndexChanged

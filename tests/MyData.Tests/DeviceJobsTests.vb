@@ -45,6 +45,21 @@ Public Class DeviceJobsTests
     End Sub
 
     <Fact>
+    Public Sub StartDelayAndTemperatureReads_RaiseTheirValues()
+        link.Replies(10) = HelperTests.Frame(10, 0, 0, 90)
+        link.Replies(11) = HelperTests.Frame(11, 4, &HB0)
+        Dim seen As New Dictionary(Of pubdef.DataType, Object)
+        AddHandler h.DataChange, Sub(e, o) seen(e) = o
+        WaitFor(pubdef.DataType.TempStartChange)
+        h.RWDelayStart(pubdef.RW.Read, 0)
+        h.RWTempStart(pubdef.RW.Read, 0)
+        Assert.True(got.WaitOne(5000))
+        Assert.Equal(New Byte() {&HAA, &H52, 10, 0, 0, 0, &H55}, link.Sent(0))
+        Assert.Equal(90, seen(pubdef.DataType.DelayStartChange))
+        Assert.Equal(120D, seen(pubdef.DataType.TempStartChange))
+    End Sub
+
+    <Fact>
     Public Sub ClockWrite_DateThenTime()
         link.Replies(5) = HelperTests.Frame(5, &H25, &H12, &H15)
         link.Replies(6) = HelperTests.Frame(6, &H20, &H43, &H10)
