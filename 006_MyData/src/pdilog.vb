@@ -35,7 +35,7 @@ Public Class pdilog
 
         ' This position is read once per press, so each move measures its offset from the press
         ' rather than adding up moves.
-        Me.curpos = Me.m_Position.GetValue(Me.PPC1)
+        If Me.m_Position IsNot Nothing Then Me.curpos = Me.m_Position.GetValue(Me.PPC1)
     End Sub
 
     Private Sub PPC1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PPC1.MouseMove
@@ -44,14 +44,14 @@ Public Class pdilog
             ' The position is set to the scroll value at press plus the pointer's travel from the
             ' press point, so the page follows the pointer. Scroll X 50, press at x 100, drag to x
             ' 70 gives 80.
-            Me.m_SetPositionMethod.Invoke(Me.PPC1, New Object() {New Point(Me.curpos.X + (Me.startPos.X - Me.endPosition.X), Me.curpos.Y + (Me.startPos.Y - Me.endPosition.Y))})
+            If Me.m_SetPositionMethod IsNot Nothing Then Me.m_SetPositionMethod.Invoke(Me.PPC1, New Object() {New Point(Me.curpos.X + (Me.startPos.X - Me.endPosition.X), Me.curpos.Y + (Me.startPos.Y - Me.endPosition.Y))})
         End If
     End Sub
 
     Private Sub PPC1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PPC1.MouseUp
         Me.isMouseDown = False
         Me.endPosition = New Point(e.X, e.Y)
-        Me.m_SetPositionMethod.Invoke(Me.PPC1, New Object() {New Point(Me.curpos.X + (Me.startPos.X - Me.endPosition.X), Me.curpos.Y + (Me.startPos.Y - Me.endPosition.Y))})
+        If Me.m_SetPositionMethod IsNot Nothing Then Me.m_SetPositionMethod.Invoke(Me.PPC1, New Object() {New Point(Me.curpos.X + (Me.startPos.X - Me.endPosition.X), Me.curpos.Y + (Me.startPos.Y - Me.endPosition.Y))})
     End Sub
 
     Private Sub PrintPreviewControl1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PPC1.MouseWheel
@@ -74,8 +74,8 @@ Public Class pdilog
 
         Me.m_Position = t.GetField("position", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
-        ' Both private PrintPreviewControl members are looked up only here, and the three mouse
-        ' handlers need both to have been found.
+        ' Both private PrintPreviewControl members are looked up only here. Mono's control has
+        ' neither, and without them the three mouse handlers leave the view where it is.
         Me.m_SetPositionMethod = t.GetMethod("SetPositionNoInvalidate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.ExactBinding Or Reflection.BindingFlags.Instance)
         Me.WindowState = FormWindowState.Maximized
         ' This replaces the designer's fixed starting zoom with a fit to the maximized window.

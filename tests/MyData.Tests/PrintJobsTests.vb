@@ -30,6 +30,10 @@ Public Class PrintJobsTests
         Return New Bitmap(New MemoryStream(File.ReadAllBytes(fn)))
     End Function
 
+    Private Shared Function Pr(f As frmCanvas) As printer
+        Return CType(GetType(frmCanvas).GetField("pr", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), printer)
+    End Function
+
     Private Shared Function Dark(b As Bitmap, x As Integer, y As Integer) As Boolean
         Return b.GetPixel(x, y).GetBrightness() < 0.5
     End Function
@@ -50,6 +54,26 @@ Public Class PrintJobsTests
                 ' The preview's Print button, its print dialog cancelled: the page goes to the printer.
                 Answering(Sub() Friendly(Of ToolStripButton)(p, "ToolStripButton1").PerformClick())
                 Assert.False(doc.PrintController.IsPreview)
+            End Using
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PressDragAndReleaseOnThePreviewPageLeaveItInUse()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            Using p As New pdilog(Pr(f))
+                Dim ppc = Friendly(Of PrintPreviewControl)(p, "PPC1")
+                ppc.Document = Friendly(Of Printing.PrintDocument)(f, "PDocument")
+                p.Show()
+                ' Left button down at (80, 80), moved and released at (64, 70), as the window system sends them.
+                For Each m In {(&H201, &H500050), (&H200, &H460040), (&H202, &H460040)}
+                    Run(ppc, "WndProc", Message.Create(ppc.Handle, m.Item1, New IntPtr(1), New IntPtr(m.Item2)))
+                Next
+                Assert.False(ppc.Capture)
+                Friendly(Of ToolStripButton)(p, "tsbcancel").PerformClick()
+                Assert.False(p.Visible)
             End Using
             f.Close()
         End Using
