@@ -40,8 +40,9 @@ Public Class printer
         gr.SmoothingMode = Drawing2D.SmoothingMode.None
         ' Mono's printer page puts lines in hundredths of an inch but text as if they were points,
         ' 100/72 too far out. Drawn in points and scaled to hundredths, both stand where they should.
+        ' Mono's printer Graphics keeps the last page's transform, so the scale is set afresh.
         If OnMono AndAlso Not form.PDocument.PrintController.IsPreview Then
-            gr.PageUnit = GraphicsUnit.Point : gr.ScaleTransform(0.72F, 0.72F)
+            gr.PageUnit = GraphicsUnit.Point : gr.ResetTransform() : gr.ScaleTransform(0.72F, 0.72F)
         End If
         pRect = e.MarginBounds
         ' The lower band holds at most 9 table lines (data rows plus one) plus the header, which

@@ -80,6 +80,30 @@ Public Class PrintJobsTests
     End Sub
 
     <Fact>
+    Public Sub LaterPrintedPagesHaveTheFirstPagesScale()
+        Using f = FileReportJobsTests.StartMain(), b As New Bitmap(1024, 724), g = Graphics.FromImage(b)
+            Dim t As New Tech With {.Name = "R1"}
+            t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
+            MyDataBase.Insert(Of Tech)(t)
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            ' The analysis block fills the band below the chart, so the two-point block goes to page 2.
+            frmmodule.cfg.RptTwoPoint = True
+            Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument"), scales As New List(Of Single), e As Printing.PrintPageEventArgs
+            doc.PrintController = New Printing.StandardPrintController
+            Pr(f).init()
+            ' Each page is drawn on the one Graphics, as Mono's printer hands it out (Print itself needs a printer).
+            Do
+                e = New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 924, 624), New Rectangle(0, 0, 1024, 724), Nothing)
+                Run(f, "PDocument_PrintPage", doc, e)
+                scales.Add(g.Transform.Elements(0))
+            Loop While e.HasMorePages AndAlso scales.Count < 9
+            Assert.Equal(2, scales.Count)
+            Assert.Equal(scales(0), scales(1))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReportHoldsTheBlocksTheSwitchesChoose()
         Using f = FileReportJobsTests.StartMain()
             f.OpenCSVFile(FileReportJobsTests.Csv(2))
