@@ -30,6 +30,10 @@ Public Class PrintJobsTests
         Return New Bitmap(New MemoryStream(File.ReadAllBytes(fn)))
     End Function
 
+    Private Shared Function Pr(f As frmCanvas) As printer
+        Return CType(GetType(frmCanvas).GetField("pr", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), printer)
+    End Function
+
     Private Shared Function Dark(b As Bitmap, x As Integer, y As Integer) As Boolean
         Return b.GetPixel(x, y).GetBrightness() < 0.5
     End Function
@@ -51,6 +55,50 @@ Public Class PrintJobsTests
                 Answering(Sub() Friendly(Of ToolStripButton)(p, "ToolStripButton1").PerformClick())
                 Assert.False(doc.PrintController.IsPreview)
             End Using
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PressDragAndReleaseOnThePreviewPageLeaveItInUse()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            Using p As New pdilog(Pr(f))
+                Dim ppc = Friendly(Of PrintPreviewControl)(p, "PPC1")
+                ppc.Document = Friendly(Of Printing.PrintDocument)(f, "PDocument")
+                p.Show()
+                ' Left button down at (80, 80), moved and released at (64, 70), as the window system sends them.
+                For Each m In {(&H201, &H500050), (&H200, &H460040), (&H202, &H460040)}
+                    Run(ppc, "WndProc", Message.Create(ppc.Handle, m.Item1, New IntPtr(1), New IntPtr(m.Item2)))
+                Next
+                Assert.False(ppc.Capture)
+                Friendly(Of ToolStripButton)(p, "tsbcancel").PerformClick()
+                Assert.False(p.Visible)
+            End Using
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LaterPrintedPagesHaveTheFirstPagesScale()
+        Using f = FileReportJobsTests.StartMain(), b As New Bitmap(1024, 724), g = Graphics.FromImage(b)
+            Dim t As New Tech With {.Name = "R1"}
+            t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
+            MyDataBase.Insert(Of Tech)(t)
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            ' The analysis block fills the band below the chart, so the two-point block goes to page 2.
+            frmmodule.cfg.RptTwoPoint = True
+            Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument"), scales As New List(Of Single), e As Printing.PrintPageEventArgs
+            doc.PrintController = New Printing.StandardPrintController
+            Pr(f).init()
+            ' Each page is drawn on the one Graphics, as Mono's printer hands it out (Print itself needs a printer).
+            Do
+                e = New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 924, 624), New Rectangle(0, 0, 1024, 724), Nothing)
+                Run(f, "PDocument_PrintPage", doc, e)
+                scales.Add(g.Transform.Elements(0))
+            Loop While e.HasMorePages AndAlso scales.Count < 9
+            Assert.Equal(2, scales.Count)
+            Assert.Equal(scales(0), scales(1))
             f.Close()
         End Using
     End Sub
