@@ -45,12 +45,14 @@ Public Class ChartJobsTests
         Run(hb, "PictureBox1_MouseMove", Nothing, New MouseEventArgs(MouseButtons.None, 0, p.X, p.Y, 0))
     End Sub
 
-    ' Answers the next modal dialog (a form or a message box) with answer, once it shows.
-    Private Shared Sub OnDialog(answer As Action(Of Form))
+    ' Answers the next modal dialog (a form or a message box) with answer, once it shows and,
+    ' where given, once ready says its Load has filled it: Mono makes a dialog visible before its
+    ' Load, and a Load that calls DoEvents lets this timer tick in the middle of it.
+    Private Shared Sub OnDialog(answer As Action(Of Form), Optional ready As Func(Of Form, Boolean) = Nothing)
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                Dim d = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
-                               If d Is Nothing Then Exit Sub
+                               If d Is Nothing OrElse (ready IsNot Nothing AndAlso Not ready(d)) Then Exit Sub
                                t.Dispose()
                                answer(d)
                            End Sub
@@ -152,10 +154,11 @@ Public Class ChartJobsTests
             Dim tp = hb.LstTwoPoint.Single
             Assert.Equal({10, 30}, {tp.StartX, tp.EndX})
             Assert.Equal(4, Friendly(Of DataGridView)(f, "dgvTwoPoint").Rows.Count)
+            ' The boxes edit the selected row; Load selects it only after a DoEvents.
             OnDialog(Sub(d)
                          d.Controls.Find("txtEnd", True)(0).Text = "40"
                          Press(d, "btnSave")
-                     End Sub)
+                     End Sub, Function(d) CType(d.Controls.Find("lv", True)(0), DataGridView).SelectedRows.Count > 0)
             Pick(f, "tsmManageTwoPoint")
             Assert.Equal(40, hb.LstTwoPoint.Single.EndX)
             f.Close()
