@@ -1,6 +1,11 @@
 Imports Model
 Imports XMLDB
 
+' Mono's first use of its configuration system, of Windows Forms and of libgdiplus is not safe from several
+' threads at once (an XmlSerializer reading the configuration while a NumTextBox was made failed the test, or
+' crashed the test host), so test classes run one at a time, as Canvas's and MyData's do.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The settings store as the program uses it, and the .dat profile file.
 ''' </summary>
