@@ -15,11 +15,16 @@ Public Class FileReportJobsTests
         Return fn
     End Function
 
+    ' The one Helper that Sub main makes for the process. Each Helper runs a worker thread for good and,
+    ' once a main window loads, a loop probing the serial ports; one per start left some 80 threads for
+    ' Mono to abort when xunit unloads the test domain, and that abort crashed the test host now and then.
+    Friend Shared ReadOnly Hlp As New Helper
+
     ' Sub main's start on an empty DATA folder: no oven, recipe or channel rows stored.
     Friend Shared Function StartMain(Optional logo As String = Nothing) As frmCanvas
         Directory.CreateDirectory(Dir)
         MyDataBase.DATAPATH = Path.Combine(Dir, "DATA" & Guid.NewGuid().ToString("N"))
-        frmmodule.ModbusHlp = New Helper
+        frmmodule.ModbusHlp = Hlp
         frmmodule.cfg = New Config With {.Logo = logo, .RptGeneral = True}
         MyDataBase.Insert(Of Config)(frmmodule.cfg)
         Dim f As New frmCanvas

@@ -5,7 +5,7 @@ Imports XMLDB
 Public Class FormsTests
     Private Shared Sub StartAsSubMain()
         MyDataBase.DATAPATH = Path.Combine(Path.GetTempPath(), "FormsTests" & Guid.NewGuid().ToString("N"))
-        frmmodule.ModbusHlp = New Helper
+        frmmodule.ModbusHlp = FileReportJobsTests.Hlp
         frmmodule.cfg = New Config()
         MyDataBase.Insert(Of Config)(frmmodule.cfg)
     End Sub
