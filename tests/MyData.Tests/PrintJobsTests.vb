@@ -43,8 +43,7 @@ Public Class PrintJobsTests
         Using f = FileReportJobsTests.StartMain()
             f.OpenCSVFile(FileReportJobsTests.Csv(2))
             Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument")
-            Dim pr = CType(GetType(frmCanvas).GetField("pr", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), printer)
-            Using p As New pdilog(pr)
+            Using p As New pdilog(Pr(f))
                 Friendly(Of PrintPreviewControl)(p, "PPC1").Document = doc
                 Answering(Sub()
                               p.Show()
