@@ -16,8 +16,8 @@ Public Class FileReportJobsTests
     End Function
 
     ' The one Helper that Sub main makes for the process. Each Helper runs a worker thread for good and,
-    ' once a main window loads, a loop probing the serial ports; one per start left some 80 threads for
-    ' Mono to abort when xunit unloads the test domain, and that abort crashed the test host now and then.
+    ' once a main window loads, a loop probing the serial ports, so a new one per start left some 80
+    ' threads running to the end of the run.
     Friend Shared ReadOnly Hlp As New Helper
 
     ' Sub main's start on an empty DATA folder: no oven, recipe or channel rows stored.
