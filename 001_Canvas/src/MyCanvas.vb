@@ -489,6 +489,7 @@ Partial Public Class MyCanvas
                         Dim gr As Graphics = Graphics.FromImage(DisplayImg)
                         gr.DrawLine(p, mp.X, DrawRect.Top, mp.X, DrawRect.Bottom)
                         CVS.Image = DisplayImg
+                        gr.Dispose()
                         RaiseEvent TimeWenUp(Me, secP, thirftP)
                     Case MO.WenUpLine
                         Dim p As New Pen(System.Drawing.Color.Black)

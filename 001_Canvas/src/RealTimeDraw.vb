@@ -599,6 +599,9 @@ Public Class RealTimeDraw
                 End If
             End If
         Next
+        ' Disposed here, not left to the finalizer: under Mono the finalizer's thread deletes it
+        ' while a later frame draws on img, which corrupts memory and crashes the process.
+        g.Dispose()
         ' Paint copies img, so this is what makes the new frame visible.
         pic.Invalidate()
     End Sub
