@@ -287,7 +287,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                 MouseDownP = e
 
                 Refresh()
-                Me.CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
             Catch ex As Exception
 
             End Try
@@ -298,7 +298,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             Dim pen1 As New Pen(Color.Black)
             pen1.DashStyle = Drawing2D.DashStyle.Dash
             gg.DrawRectangle(pen1, New Rectangle(Math.Min(MouseDownP.X, e2.X), Math.Min(MouseDownP.Y, e2.Y), Math.Abs(MouseDownP.X - e2.X), Math.Abs(MouseDownP.Y - e2.Y)))
-            Me.CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+            Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
             gg.Dispose()
         End If
     End Sub
@@ -530,7 +530,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                                 LstLabels.Add(xxz)
                             End If
                             Me.Refresh()
-                            CVS.CreateGraphics.DrawImage(Me.DisplayImg, Point.Empty)
+                            Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(Me.DisplayImg, Point.Empty) : End Using
                             MouseDownP = New Point(0, 0)
 
                         Case pub.MO.时间温度
@@ -563,7 +563,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                                 Exit Sub
                             Else
                                 Me.Refresh()
-                                Me.CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                                Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
                                 Dim v1 As PointF = GetPointShiJiValue(MouseDownP)
                                 Dim v2 As PointF = GetPointShiJiValue(New Point(e.X, e.Y))
                                 SelectRect = New RectangleF(Math.Min(v1.X, v2.X), Math.Min(v1.Y, v2.Y), Math.Abs(v2.X - v1.X), Math.Abs(v1.Y - v2.Y))
@@ -690,7 +690,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                 Next
             Next
             Try
-                Me.CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
                 Me.CVS.Image = DisplayImg
                 gg.Dispose()
             Catch ex As Exception
@@ -748,7 +748,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             pen1.DashStyle = Drawing2D.DashStyle.Dash
             Using gg As Graphics = Graphics.FromImage(lblimg)
                 gg.DrawLine(pen1, Me.DrawRect.X, e2.Y, Me.DrawRect.Right, e2.Y)
-                Me.CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+                Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
 
             End Using
         End Using
@@ -759,7 +759,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             pen1.DashStyle = Drawing2D.DashStyle.Dash
             Using gg As Graphics = Graphics.FromImage(lblimg)
                 gg.DrawLine(pen1, e2.X, Me.DrawRect.Top, e2.X, Me.DrawRect.Bottom)
-                Me.CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+                Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
 
             End Using
         End Using
@@ -804,7 +804,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
         If Me.MouseOperate <> pub.MO.wenben Then
             gs.DrawString(tmpBiaozhuStr, f, New SolidBrush(Color.Blue), drawSz.X, drawSz.Y - sz.Height / 2)
         End If
-        Me.CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+        Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
         gs.Dispose()
     End Sub
 
@@ -815,7 +815,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
         Dim pen1 As New Pen(Color.Black)
         pen1.DashStyle = Drawing2D.DashStyle.Dash
         gg.DrawRectangle(pen1, New Rectangle(Math.Min(MouseDownP.X, e2.X), Math.Min(MouseDownP.Y, e2.Y), Math.Abs(MouseDownP.X - e2.X), Math.Abs(MouseDownP.Y - e2.Y)))
-        Me.CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+        Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
         gg.Dispose()
     End Sub
     Public Sub DrawResizeWuQuLine(ByVal e As Point)
@@ -829,7 +829,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
         Dim n As Integer = My.Computer.Clock.TickCount
 
         Me.Refresh()
-        Me.CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+        Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
         MouseDownP = e
     End Sub
 
@@ -869,7 +869,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                         Dim gs As Graphics = Graphics.FromImage(lblimg)
                         gs.DrawRectangle(Pens.Firebrick, New Rectangle(ppp.X - 3, ppp.Y - 3, 7, 7))
                         gs.FillRectangle(Brushes.Blue, New Rectangle(ppp.X - 4, ppp.Y - 4, 9, 9))
-                        Me.CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+                        Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
                         r = True
                         ' The first match wins. The highlight goes on a copy of DisplayImg, so
                         ' it disappears on the next paint.
@@ -884,7 +884,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             If r Then
                 Refresh()
             End If
-            CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+            Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
         End If
     End Sub
     Public Function GetInfos(ByVal e As Point) As List(Of GetInfo)
@@ -940,7 +940,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                 CRect.X = tmppf.X - pt.X
                 CRect.Y = tmppf.Y + Math.Round(pt.Y, 1)
                 Refresh()
-                CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
 
             End If
         Catch ex As Exception
@@ -1357,7 +1357,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             Next
 
         End Using
-        pic.CreateGraphics.DrawImage(TmpImg, Point.Empty)
+        Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(TmpImg, Point.Empty) : End Using
     End Sub
     Private Sub DrawTwoPoint(ByVal gr As Graphics)
         Dim m As New Drawing2D.Matrix
@@ -1856,7 +1856,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             gs.DrawLine(p, pts(0), pts(1))
 
         End Using
-        pic.CreateGraphics.DrawImage(TmpImg, Point.Empty)
+        Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(TmpImg, Point.Empty) : End Using
         TmpImg.Dispose()
     End Sub
 
@@ -1876,7 +1876,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
             gs.DrawLine(p, pts(0), pts(1))
 
         End Using
-        pic.CreateGraphics.DrawImage(TmpImg, Point.Empty)
+        Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(TmpImg, Point.Empty) : End Using
     End Sub
     Private Sub DrawNewGrid(ByVal gr As Graphics)
         Dim v, j, l, t As Decimal
@@ -1919,7 +1919,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
                 pic.Cursor = SelectObj.cur
                 CaleSelectObject(SelectObj, e, MouseDownP)
                 Refresh()
-                pic.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
             End If
         Catch ex As Exception
 

@@ -269,7 +269,7 @@ Partial Public Class MyCanvas
                     CurrFileInfo.LineChanged = True
                     MouseDownP = e
                     Me.Refresh()
-                    CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                    Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
                 End If
             Catch ex As Exception
 
@@ -281,7 +281,7 @@ Partial Public Class MyCanvas
             p.DashStyle = DashStyle.Dash
 
             gr.DrawRectangle(p, New Rectangle(Math.Min(MouseDownP.X, e2.X), Math.Min(MouseDownP.Y, e2.Y), Math.Abs(MouseDownP.X - e2.X), Math.Abs(MouseDownP.Y - e2.Y)))
-            CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+            Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
             gr.Dispose()
         End If
 
@@ -478,7 +478,7 @@ Partial Public Class MyCanvas
                         If li.StringValue <> "" Or li.Info <> "" Then LstLabels.Add(li)
 
                         Me.Refresh()
-                        CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                        Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
 
                         MouseDownP = New Point(0, 0)
                     Case MO.WenTimeUpLine
@@ -510,7 +510,7 @@ Partial Public Class MyCanvas
                             Exit Sub
                         Else
                             Me.Refresh()
-                            CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                            Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
                             Dim tp1 As PointF = GetPointShiJiValue(MouseDownP)
                             Dim tp2 As PointF = GetPointShiJiValue(New Point(e.X, e.Y))
                             SelectRect = New RectangleF(Math.Min(tp1.X, tp2.X), Math.Min(tp1.Y, tp2.Y), Math.Abs(tp2.X - tp1.X), Math.Abs(tp1.Y - tp2.Y))
@@ -630,7 +630,7 @@ Partial Public Class MyCanvas
 
             Try
 
-                Me.CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                Using onScreen As Graphics = Me.CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
                 CVS.Image = Me.DisplayImg
                 gr.Dispose()
             Catch ex As Exception
@@ -700,7 +700,7 @@ Partial Public Class MyCanvas
             p.DashStyle = Drawing2D.DashStyle.Dash
             Using gr As Graphics = Graphics.FromImage(lblimg)
                 gr.DrawLine(p, DrawRect.X, e2.Y, DrawRect.Right, e2.Y)
-                CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+                Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
             End Using
         End Using
     End Sub
@@ -710,7 +710,7 @@ Partial Public Class MyCanvas
             p.DashStyle = Drawing2D.DashStyle.Dash
             Using gr As Graphics = Graphics.FromImage(lblimg)
                 gr.DrawLine(p, e2.X, DrawRect.Top, e2.X, DrawRect.Bottom)
-                CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+                Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
             End Using
         End Using
     End Sub
@@ -744,7 +744,7 @@ Partial Public Class MyCanvas
             gr.DrawString(tmpBiaozhuStr, f, New SolidBrush(System.Drawing.Color.Blue), mp2.X, mp2.Y - s.Height / 2)
         End If
 
-        CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+        Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
         gr.Dispose()
     End Sub
     Public Sub DrawZoomRect(ByVal e2 As Point)
@@ -755,7 +755,7 @@ Partial Public Class MyCanvas
 
         gr.DrawRectangle(p, New Rectangle(Math.Min(MouseDownP.X, e2.X), Math.Min(MouseDownP.Y, e2.Y), Math.Abs(MouseDownP.X - e2.X), Math.Abs(MouseDownP.Y - e2.Y)))
 
-        CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+        Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
         gr.Dispose()
     End Sub
 
@@ -767,7 +767,7 @@ Partial Public Class MyCanvas
         CurrOven.InTime += mpf.X
         Dim tc As Int32 = My.Computer.Clock.TickCount
         Me.Refresh()
-        CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+        Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
         MouseDownP = e
     End Sub
     Public Sub SelectRevisePoint(ByVal e As Point)
@@ -802,7 +802,7 @@ Partial Public Class MyCanvas
                             gr.DrawRectangle(Pens.Firebrick, New Rectangle(pf2.X - 3, pf2.Y - 3, 7, 7))
                             gr.FillRectangle(Brushes.Blue, New Rectangle(pf2.X - 4, pf2.Y - 4, 9, 9))
 
-                            CVS.CreateGraphics.DrawImage(lblimg, Point.Empty)
+                            Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(lblimg, Point.Empty) : End Using
                             b = True
                             Exit Sub
                         Else
@@ -812,7 +812,7 @@ Partial Public Class MyCanvas
                 End If
             Next
             If b Then Me.Refresh()
-            CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+            Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
         End If
 
     End Sub
@@ -861,7 +861,7 @@ Partial Public Class MyCanvas
                 Me.CRect.X = tmppf.X - mpf.X
                 Me.CRect.Y = tmppf.Y + Math.Round(mpf.Y, 1)
                 Me.Refresh()
-                CVS.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                Using onScreen As Graphics = CVS.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
             End If
         Catch ex As Exception
 
@@ -1281,7 +1281,7 @@ Partial Public Class MyCanvas
                 gr.DrawLine(pen, p(i), p(i + 1))
             Next
         End Using
-        pic.CreateGraphics.DrawImage(TmpImg, Point.Empty)
+        Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(TmpImg, Point.Empty) : End Using
 
     End Sub
     Private Sub DrawTwoPoint(ByVal gr As Graphics)
@@ -1672,7 +1672,7 @@ Partial Public Class MyCanvas
             End If
             gr.DrawLine(pen, p(0), p(1))
         End Using
-        pic.CreateGraphics.DrawImage(TmpImg, Point.Empty)
+        Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(TmpImg, Point.Empty) : End Using
         TmpImg.Dispose()
     End Sub
     Public Sub DrawHorizontalLine(ByVal e2 As Point, ByVal pic As PictureBox)
@@ -1691,7 +1691,7 @@ Partial Public Class MyCanvas
 
             gr.DrawLine(pen, p(0), p(1))
         End Using
-        pic.CreateGraphics.DrawImage(TmpImg, Point.Empty)
+        Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(TmpImg, Point.Empty) : End Using
 
     End Sub
 
@@ -1741,7 +1741,7 @@ Partial Public Class MyCanvas
                 pic.Cursor = SelectObj.cur
                 CaleSelectObject(SelectObj, e, MouseDownP)
                 Me.Refresh()
-                pic.CreateGraphics.DrawImage(DisplayImg, Point.Empty)
+                Using onScreen As Graphics = pic.CreateGraphics : onScreen.DrawImage(DisplayImg, Point.Empty) : End Using
 
             End If
 
