@@ -273,6 +273,8 @@ Partial Public Class frmCanvas
         If PDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             pr.init()
             PDocument.Print()
+            ' The chart was drawn at the printed size; it is resized back to its control, as after a preview.
+            HB.ReSizeCanvas(HB.CVS.Size) : HB.Refresh()
         End If
     End Sub
     ''' <summary>

@@ -54,6 +54,12 @@ Public Class pdilog
         If Me.m_SetPositionMethod IsNot Nothing Then Me.m_SetPositionMethod.Invoke(Me.PPC1, New Object() {New Point(Me.curpos.X + (Me.startPos.X - Me.endPosition.X), Me.curpos.Y + (Me.startPos.Y - Me.endPosition.Y))})
     End Sub
 
+    ' Mono hands the wheel to the focused control only, and a click does not focus the page, so the
+    ' page takes the focus when the pointer comes onto it.
+    Private Sub PPC1_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles PPC1.MouseEnter
+        PPC1.Focus()
+    End Sub
+
     Private Sub PrintPreviewControl1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PPC1.MouseWheel
         Dim zoom As Double = Me.PPC1.Zoom
         ' The limit is checked before the 0.1 step, so zoom can end near 5.1 or 0.1. A Delta of

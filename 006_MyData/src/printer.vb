@@ -343,7 +343,9 @@ below:
                 Dim reScale As Single = form.picLogo.Height / drawrect.Height
                 gr.DrawImage(bmpl, drawrect, New Rectangle(0, 0, bmpl.Width, bmpl.Height), GraphicsUnit.Pixel)
                 For Each l As Label In form.picLogo.Controls
-                    If l.Enabled Then
+                    ' A box is shown while its channel is (cbx_CheckedChanged). Its Enabled is not read:
+                    ' under Mono the modal preview disables the main window, and with it every box.
+                    If form.HB.Lines(l.Tag).Display Then
                         Dim lableb As New Bitmap(l.Width, l.Height)
                         l.DrawToBitmap(lableb, New Rectangle(0, 0, l.Width / reScale, l.Height / reScale))
                         gr.DrawImage(lableb, drawrect.X + l.Left / reScale, drawrect.Y + l.Top / reScale)

@@ -59,6 +59,44 @@ Public Class PrintJobsTests
     End Sub
 
     <Fact>
+    Public Sub PrintFromTheFileMenuLeavesTheChartAtItsOwnSize()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            ' The print dialog answered OK: the report goes to the installed printer (.ci/run adds a PDF printer).
+            Answering(Sub() Friendly(Of ToolStripMenuItem)(f, "tsmPrint").PerformClick(), Sub(d) d.AcceptButton.PerformClick())
+            Assert.True(Pr(f).imgPrinted)
+            Dim hb = FileReportJobsTests.HB(f)
+            Assert.Equal(hb.CVS.Size, hb.DisplayImg.Size)
+            Assert.Equal(New Rectangle(50, 20, hb.CVS.Width - 60, hb.CVS.Height - 70), hb.DrawRect)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WheelOverThePreviewPageZooms()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(2))
+            Using p As New pdilog(Pr(f))
+                Dim ppc = Friendly(Of PrintPreviewControl)(p, "PPC1")
+                ppc.Document = Friendly(Of Printing.PrintDocument)(f, "PDocument")
+                Dim focused As Boolean, zoom As Double
+                ' Mono sends the wheel to the focused control. Once the page is drawn (Mono's status dialog for the
+                ' drawing leaves nothing focused), the pointer coming onto it gives it the focus.
+                Answering(Sub() p.ShowDialog(), Sub(d)
+                                                    For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(10) : Next
+                                                    Run(ppc, "OnMouseEnter", EventArgs.Empty)
+                                                    focused = ppc.Focused : zoom = ppc.Zoom
+                                                    Run(ppc, "WndProc", Message.Create(ppc.Handle, &H20A, New IntPtr(120 << 16), New IntPtr(&H500050)))
+                                                    d.Close()
+                                                End Sub)
+                Assert.True(focused)
+                Assert.Equal(zoom + 0.1, ppc.Zoom, 6)
+            End Using
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PressDragAndReleaseOnThePreviewPageLeaveItInUse()
         Using f = FileReportJobsTests.StartMain()
             f.OpenCSVFile(FileReportJobsTests.Csv(2))
@@ -158,6 +196,11 @@ Public Class PrintJobsTests
             Assert.True(Enumerable.Range(585, 260).Any(Function(x) Enumerable.Range(52, 22).Any(Function(y) before.GetPixel(x, y) <> after.GetPixel(x, y))))
             ' The logo box is in the details column, the right quarter.
             Assert.True(Enumerable.Range(852, 265).Any(Function(x) Enumerable.Range(75, 550).Any(Function(y) after.GetPixel(x, y).ToArgb = Color.Magenta.ToArgb)))
+            ' Channel 1's numbered box stands on the logo, also while a modal dialog (under Mono the preview) disables the window.
+            f.Enabled = False
+            Dim boxed = Report(f), box = FileReportJobsTests.HB(f).CurrChannel(0).color.ToArgb
+            f.Enabled = True
+            Assert.True(Enumerable.Range(852, 265).Any(Function(x) Enumerable.Range(75, 550).Any(Function(y) boxed.GetPixel(x, y).ToArgb = box)))
             f.Close()
         End Using
     End Sub
