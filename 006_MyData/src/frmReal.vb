@@ -15,13 +15,16 @@ Public Class frmReal
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub tsbStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
-        ' Offers to save an unsaved earlier run before a new run starts, because Saved is reset to
-        ' False just below.
+        ' Offers to save an unsaved earlier run before a new run starts, because the run is cleared
+        ' and Saved is reset to False just below.
         If rd1.HaveData = True And rd1.Saved = False Then
             If MessageBox.Show(LanManage.Ins.GetString("保存上次实时数据"), LanManage.Ins.GetString("提示"), MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
                 btnSave_Click(Nothing, Nothing)
             End If
         End If
+        ' Each run is a recording of its own. Clear also empties the channel list that the drawing
+        ' indexes, so the list is built again.
+        rd1.Clear() : rd1.LineNum = ModbusHlp.ChannelNum
         ' The combo text is the poll interval in seconds. spd adds that interval to each timed
         ' statistic per reading, so those totals are in seconds.
         Me.rd1.Speed = CType(Me.cbxSpeed.Text.ToString(), Decimal)

@@ -4,6 +4,8 @@
 ''' read from the logger when the dialog opens.
 ''' </summary>
 Public Class frmSetStart
+    ' The logger's values (DelayStartChange, TempStartChange) that have come since the dialog opened.
+    Private ReadOnly replied As New HashSet(Of pubdef.DataType)
 
     Private Sub frmSetStart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Text = LanManage.Ins.GetString("启动方式")
@@ -33,13 +35,19 @@ Public Class frmSetStart
         End If
     End Sub
 
+    ' Each value is shown once, so no later reply overwrites what was typed.
     Private Sub UpdateStart(ByVal e As pubdef.DataType, ByVal obj As Object)
+        If Not replied.Add(e) Then Return
         If e = pubdef.DataType.DelayStartChange Then nudDelay.Value = CInt(obj) Else nudTemp.Value = CDec(obj)
+        cbxStartType_SelectedIndexChanged(cbxStartType, EventArgs.Empty)
     End Sub
 
+    ' The two fields and OK wait for both of the logger's values; before them OK would write the
+    ' designer's values.
     Private Sub cbxStartType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxStartType.SelectedIndexChanged
-        nudDelay.Enabled = cbxStartType.SelectedIndex = Module1.StartType.时间触发
-        nudTemp.Enabled = cbxStartType.SelectedIndex = Module1.StartType.温度触发
+        nudDelay.Enabled = replied.Count = 2 AndAlso cbxStartType.SelectedIndex = Module1.StartType.时间触发
+        nudTemp.Enabled = replied.Count = 2 AndAlso cbxStartType.SelectedIndex = Module1.StartType.温度触发
+        OK_Button.Enabled = replied.Count = 2
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click

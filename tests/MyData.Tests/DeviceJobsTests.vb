@@ -60,6 +60,30 @@ Public Class DeviceJobsTests
     End Sub
 
     <Fact>
+    Public Sub StartModeDialog_WaitsForBothOfTheLoggersValues()
+        link.Replies(10) = HelperTests.Frame(10, 0, 0, 90)
+        h.CurrHelper = link
+        frmmodule.ModbusHlp = h : frmmodule.cfg = New Config
+        Using f As New frmSetStart
+            f.Show()
+            Dim ok = CanvasJobsTests.Friendly(Of Button)(f, "OK_Button"), delay = CanvasJobsTests.Friendly(Of NumericUpDown)(f, "nudDelay")
+            Dim t0 = Now
+            While (delay.Value <> 90 OrElse link.Sent.Count < 2) AndAlso (Now - t0).TotalSeconds < 5
+                Application.DoEvents()
+            End While
+            ' The delay has come, the start temperature not yet: OK would write the designer's 50 ℃.
+            Assert.Equal(90D, delay.Value)
+            Assert.False(ok.Enabled)
+            link.Feed(HelperTests.Frame(11, 4, &HB0))
+            While Not ok.Enabled AndAlso (Now - t0).TotalSeconds < 5
+                Application.DoEvents()
+            End While
+            Assert.Equal(120D, CanvasJobsTests.Friendly(Of NumericUpDown)(f, "nudTemp").Value)
+            Assert.True(ok.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ClockWrite_DateThenTime()
         link.Replies(5) = HelperTests.Frame(5, &H25, &H12, &H15)
         link.Replies(6) = HelperTests.Frame(6, &H20, &H43, &H10)
@@ -85,6 +109,46 @@ Public Class DeviceJobsTests
         Assert.True(got.WaitOne(5000))
         Assert.Equal(New Byte() {&HAA, &H58, 4, 0, 0, 0, &H55}, link.Sent(1))
         Assert.Empty(h.FileInfo)
+    End Sub
+
+    <Fact>
+    Public Sub RealTime_EachStartBeginsANewRecording()
+        Using main = FileReportJobsTests.StartMain()
+            link.Replies(7) = HelperTests.Frame(7, 0, &HFA, 1, 0) ' 25.0, 25.6
+            h.ChannelNum = 2 : h.CurrHelper = link
+            frmmodule.ModbusHlp = h
+            Using f As New frmReal
+                f.Show()
+                Dim rd = CanvasJobsTests.Friendly(Of Canvas.RealTimeDraw)(f, "rd1")
+                Dim readings = Sub(n As Integer)
+                                   Dim t0 = Now
+                                   While rd.DataNum < n AndAlso (Now - t0).TotalSeconds < 5
+                                       Application.DoEvents()
+                                   End While
+                               End Sub
+                CanvasJobsTests.Run(f, "tsbStart_Click", Nothing, EventArgs.Empty)
+                readings(2)
+                CanvasJobsTests.Run(f, "btnStop_Click", Nothing, EventArgs.Empty)
+                link.Replies.Remove(7)
+                ' 开始 again, "save the last run?" answered No: the chart starts empty, with both channels.
+                Dim t As New Windows.Forms.Timer With {.Interval = 50}
+                AddHandler t.Tick, Sub()
+                                       For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                                           d.DialogResult = DialogResult.No
+                                       Next
+                                   End Sub
+                t.Start()
+                CanvasJobsTests.Run(f, "tsbStart_Click", Nothing, EventArgs.Empty)
+                t.Dispose()
+                Assert.Equal(0, rd.DataNum)
+                Assert.Equal(2, rd.LineNum)
+                link.Replies(7) = HelperTests.Frame(7, 0, &HFA, 1, 0)
+                readings(1)
+                Assert.NotEqual(0, rd.DataNum)
+                CanvasJobsTests.Run(f, "btnStop_Click", Nothing, EventArgs.Empty)
+            End Using
+            main.Close()
+        End Using
     End Sub
 
     <Fact>
