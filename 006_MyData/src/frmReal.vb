@@ -58,6 +58,7 @@ Public Class frmReal
         Dim MyThread1 As New Thread(AddressOf Me.read)   '建立线程  
         ' A background thread does not keep the process alive after the window closes.
         MyThread1.IsBackground = True
+        RunThread = MyThread1
         IsRun = True
         ' The interval is converted from seconds to milliseconds, e.g. "0.5" gives a 500 ms sleep.
         MyThread1.Start(CType(cbxSpeed.Text, Double) * 1000)
@@ -114,6 +115,9 @@ Public Class frmReal
     End Sub
 
     Dim IsRun As Boolean
+    ' The current run's polling thread. An earlier run's thread, still asleep when 开始 is pressed
+    ' again, ends instead of polling alongside it.
+    Dim RunThread As Thread
     Dim RC As RealConfig
 
     Sub New()
@@ -131,7 +135,7 @@ Public Class frmReal
     Public Sub read(ByVal slptm As Integer)
         ModbusHlp.ReadAllTemp()
         Thread.Sleep(500)
-        While IsRun
+        While IsRun AndAlso Thread.CurrentThread Is RunThread
             ModbusHlp.ReadAllTemp()
             Thread.Sleep(slptm)
         End While
