@@ -11,6 +11,14 @@ Public Class DeviceJobsTests
         h.CurrHelper = link
     End Sub
 
+    ' Lets the window's messages run until done says so, 5 s at most.
+    Private Shared Sub PumpUntil(done As Func(Of Boolean))
+        Dim t0 = Now
+        While Not done() AndAlso (Now - t0).TotalSeconds < 5
+            Application.DoEvents()
+        End While
+    End Sub
+
     <Fact>
     Public Sub IntervalWrite_IsFollowedByTheClearThatClosesTheDialog()
         link.Replies(1) = HelperTests.Frame(1, 0, 7, &HD0) ' 2000 ms
@@ -20,10 +28,7 @@ Public Class DeviceJobsTests
         Using f As New frmSetInterval
             f.Show()
             h.RWInterval(pubdef.RW.Write, 2D)
-            Dim t0 = Now
-            While f.DialogResult <> DialogResult.OK AndAlso (Now - t0).TotalSeconds < 5
-                Application.DoEvents()
-            End While
+            PumpUntil(Function() f.DialogResult = DialogResult.OK)
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
         Assert.Equal(New Byte() {&HAA, &H58, 1, 0, 7, &HD0, &H55}, link.Sent(0))
@@ -67,17 +72,12 @@ Public Class DeviceJobsTests
         Using f As New frmSetStart
             f.Show()
             Dim ok = CanvasJobsTests.Friendly(Of Button)(f, "OK_Button"), delay = CanvasJobsTests.Friendly(Of NumericUpDown)(f, "nudDelay")
-            Dim t0 = Now
-            While (delay.Value <> 90 OrElse link.Sent.Count < 2) AndAlso (Now - t0).TotalSeconds < 5
-                Application.DoEvents()
-            End While
+            PumpUntil(Function() delay.Value = 90 AndAlso link.Sent.Count >= 2)
             ' The delay has come, the start temperature not yet: OK would write the designer's 50 ℃.
             Assert.Equal(90D, delay.Value)
             Assert.False(ok.Enabled)
             link.Feed(HelperTests.Frame(11, 4, &HB0))
-            While Not ok.Enabled AndAlso (Now - t0).TotalSeconds < 5
-                Application.DoEvents()
-            End While
+            PumpUntil(Function() ok.Enabled)
             Assert.Equal(120D, CanvasJobsTests.Friendly(Of NumericUpDown)(f, "nudTemp").Value)
             Assert.True(ok.Enabled)
         End Using
@@ -120,30 +120,16 @@ Public Class DeviceJobsTests
             Using f As New frmReal
                 f.Show()
                 Dim rd = CanvasJobsTests.Friendly(Of Canvas.RealTimeDraw)(f, "rd1")
-                Dim readings = Sub(n As Integer)
-                                   Dim t0 = Now
-                                   While rd.DataNum < n AndAlso (Now - t0).TotalSeconds < 5
-                                       Application.DoEvents()
-                                   End While
-                               End Sub
                 CanvasJobsTests.Run(f, "tsbStart_Click", Nothing, EventArgs.Empty)
-                readings(2)
+                PumpUntil(Function() rd.DataNum >= 2)
                 CanvasJobsTests.Run(f, "btnStop_Click", Nothing, EventArgs.Empty)
                 link.Replies.Remove(7)
                 ' 开始 again, "save the last run?" answered No: the chart starts empty, with both channels.
-                Dim t As New Windows.Forms.Timer With {.Interval = 50}
-                AddHandler t.Tick, Sub()
-                                       For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToList()
-                                           d.DialogResult = DialogResult.No
-                                       Next
-                                   End Sub
-                t.Start()
-                CanvasJobsTests.Run(f, "tsbStart_Click", Nothing, EventArgs.Empty)
-                t.Dispose()
+                PrintJobsTests.Answering(Sub() CanvasJobsTests.Run(f, "tsbStart_Click", Nothing, EventArgs.Empty), Sub(d) d.DialogResult = DialogResult.No)
                 Assert.Equal(0, rd.DataNum)
                 Assert.Equal(2, rd.LineNum)
                 link.Replies(7) = HelperTests.Frame(7, 0, &HFA, 1, 0)
-                readings(1)
+                PumpUntil(Function() rd.DataNum >= 1)
                 Assert.NotEqual(0, rd.DataNum)
                 CanvasJobsTests.Run(f, "btnStop_Click", Nothing, EventArgs.Empty)
             End Using

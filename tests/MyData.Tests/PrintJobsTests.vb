@@ -9,7 +9,7 @@ Public Class PrintJobsTests
     Private Shared ReadOnly Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "PrintJobs" & Guid.NewGuid().ToString("N"))).FullName
 
     ' Runs act while a timer answers every modal dialog it opens (message boxes are closed).
-    Private Shared Sub Answering(act As Action, Optional answer As Action(Of Form) = Nothing)
+    Friend Shared Sub Answering(act As Action, Optional answer As Action(Of Form) = Nothing)
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
