@@ -1404,6 +1404,7 @@ Public Module frmmodule
                     index = dgv.Rows.Add()
                     Dim row As DataGridViewRow = dgv.Rows(index)
                     row.Cells(0).Value = HB.CurrChannel(i).Title
+                    row.Tag = i
                     Dim colIndex As Integer = 1
                     Dim dr As Model.LineInfo = HB.Lines(i)
                     For idc = 0 To twlst.Count - 1

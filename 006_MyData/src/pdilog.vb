@@ -60,6 +60,12 @@ Public Class pdilog
         PPC1.Focus()
     End Sub
 
+    ' A preview that opens under a still pointer gets no MouseEnter, and drawing the pages takes the
+    ' focus away, so the page is drawn, then focused, as soon as the window shows.
+    Private Sub pdilog_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        PPC1.Update() : PPC1.Focus()
+    End Sub
+
     Private Sub PrintPreviewControl1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PPC1.MouseWheel
         Dim zoom As Double = Me.PPC1.Zoom
         ' The limit is checked before the 0.1 step, so zoom can end near 5.1 or 0.1. A Delta of

@@ -338,9 +338,9 @@ below:
                 ' by 400/263 ≈ 1.52 to 263 x 131, offset by 2 and 18.
                 Dim scale = Math.Max(bmpl.Width / (rect_Mex.Width - 4), bmpl.Height / (rect_Mex.Height - 4))
                 Dim drawrect As Rectangle = New Rectangle((rect_Mex.Width - bmpl.Width / scale) \ 2 + rect_Mex.X, (rect_Mex.Height - bmpl.Height / scale) \ 2 + rect_Mex.Y, bmpl.Width / scale, bmpl.Height / scale)
-                ' Labels placed on picLogo are drawn at the same ratio, so they keep their
-                ' position on the resized logo.
-                Dim reScale As Single = form.picLogo.Height / drawrect.Height
+                ' picLogo shows the logo at its own size from its top left, so labels placed on it
+                ' are drawn at the logo's ratio and keep their position on the resized logo.
+                Dim reScale As Single = bmpl.Height / drawrect.Height
                 gr.DrawImage(bmpl, drawrect, New Rectangle(0, 0, bmpl.Width, bmpl.Height), GraphicsUnit.Pixel)
                 For Each l As Label In form.picLogo.Controls
                     ' A box is shown while its channel is (cbx_CheckedChanged). Its Enabled is not read:
@@ -670,9 +670,8 @@ below:
         For i As Integer = 0 To form.dgvTwoPoint.Rows.Count - 1
             str = form.dgvTwoPoint.Rows(i).Cells(0).Value
             rectf = New Rectangle(rect_d.X, rect_d.Y + i * CellH, CellW, CellH)
-            ' Row labels take their colour from HB.Lines at the same index, so dgvTwoPoint must
-            ' have no more rows than HB.Lines has.
-            Using brush As New SolidBrush(frmCanvas.Ins.HB.Lines(i).Color)
+            ' A row's Tag is the index of its line in HB.Lines (FillTwoPoint).
+            Using brush As New SolidBrush(frmCanvas.Ins.HB.Lines(form.dgvTwoPoint.Rows(i).Tag).Color)
                 gr.DrawString(str, font, brush, rectf, stf)
             End Using
             For j = TwoCol To Math.Min(form.dgvTwoPoint.Columns.Count, (TwoCol + 9)) - 1

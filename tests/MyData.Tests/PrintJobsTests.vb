@@ -79,16 +79,19 @@ Public Class PrintJobsTests
             Using p As New pdilog(Pr(f))
                 Dim ppc = Friendly(Of PrintPreviewControl)(p, "PPC1")
                 ppc.Document = Friendly(Of Printing.PrintDocument)(f, "PDocument")
-                Dim focused As Boolean, zoom As Double
-                ' Mono sends the wheel to the focused control. Once the page is drawn (Mono's status dialog for the
-                ' drawing leaves nothing focused), the pointer coming onto it gives it the focus.
+                Dim openedFocused, focused As Boolean, zoom As Double
+                ' Mono sends the wheel to the focused control. The page is focused once drawn (Mono's status dialog for
+                ' the drawing leaves nothing focused), and again when the pointer comes onto it after the focus moved.
                 Answering(Sub() p.ShowDialog(), Sub(d)
                                                     For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(10) : Next
+                                                    openedFocused = ppc.Focused
+                                                    Dim other As New TextBox : d.Controls.Add(other) : other.Focus()
                                                     Run(ppc, "OnMouseEnter", EventArgs.Empty)
                                                     focused = ppc.Focused : zoom = ppc.Zoom
                                                     Run(ppc, "WndProc", Message.Create(ppc.Handle, &H20A, New IntPtr(120 << 16), New IntPtr(&H500050)))
                                                     d.Close()
                                                 End Sub)
+                Assert.True(openedFocused)
                 Assert.True(focused)
                 Assert.Equal(zoom + 0.1, ppc.Zoom, 6)
             End Using
@@ -197,10 +200,30 @@ Public Class PrintJobsTests
             ' The logo box is in the details column, the right quarter.
             Assert.True(Enumerable.Range(852, 265).Any(Function(x) Enumerable.Range(75, 550).Any(Function(y) after.GetPixel(x, y).ToArgb = Color.Magenta.ToArgb)))
             ' Channel 1's numbered box stands on the logo, also while a modal dialog (under Mono the preview) disables the window.
+            ' Placed on the middle of the 20 x 10 logo (picLogo shows it unscaled), the box is printed there.
+            Friendly(Of PictureBox)(f, "picLogo").Controls("box1").Location = New Point(10, 5)
             f.Enabled = False
             Dim boxed = Report(f), box = FileReportJobsTests.HB(f).CurrChannel(0).color.ToArgb
             f.Enabled = True
-            Assert.True(Enumerable.Range(852, 265).Any(Function(x) Enumerable.Range(75, 550).Any(Function(y) boxed.GetPixel(x, y).ToArgb = box)))
+            Dim logo = (From x In Enumerable.Range(852, 265) From y In Enumerable.Range(75, 550) Where after.GetPixel(x, y).ToArgb = Color.Magenta.ToArgb Select New Point(x, y)).ToList()
+            Dim onBox = (From x In Enumerable.Range(852, 265) From y In Enumerable.Range(75, 550) Where boxed.GetPixel(x, y).ToArgb = box Select New Point(x, y)).First()
+            Assert.InRange(onBox.X - (logo.Min(Function(p) p.X) + logo.Max(Function(p) p.X)) \ 2, -1, 3)
+            Assert.InRange(onBox.Y - (logo.Min(Function(p) p.Y) + logo.Max(Function(p) p.Y)) \ 2, -1, 3)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TwoPointRowsArePrintedInTheirOwnChannelsColour()
+        Using f = FileReportJobsTests.StartMain()
+            f.OpenCSVFile(FileReportJobsTests.Csv(3))
+            Dim hb = FileReportJobsTests.HB(f)
+            hb.pnChannel.Controls.OfType(Of CheckBox).First(Function(c) CInt(c.Tag) = 1).Checked = False
+            frmmodule.cfg.RptGeneral = False : frmmodule.cfg.RptTwoPoint = True
+            ' The two-point block fills the band below the chart; its rows are CH1 and CH3.
+            Dim page = Report(f), band = From x In Enumerable.Range(0, 1169) From y In Enumerable.Range(653, 170) Select page.GetPixel(x, y).ToArgb
+            Assert.Contains(hb.Lines(2).Color.ToArgb, band)
+            Assert.DoesNotContain(hb.Lines(1).Color.ToArgb, band)
             f.Close()
         End Using
     End Sub
