@@ -43,11 +43,11 @@ Public Class frmSetStart
     End Sub
 
     ' The two fields and OK wait for both of the logger's values; before them OK would write the
-    ' designer's values.
+    ' designer's values. With no link OK stays usable, so that it tells the user to connect.
     Private Sub cbxStartType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxStartType.SelectedIndexChanged
         nudDelay.Enabled = replied.Count = 2 AndAlso cbxStartType.SelectedIndex = Module1.StartType.时间触发
         nudTemp.Enabled = replied.Count = 2 AndAlso cbxStartType.SelectedIndex = Module1.StartType.温度触发
-        OK_Button.Enabled = replied.Count = 2
+        OK_Button.Enabled = replied.Count = 2 OrElse Not ModbusHlp.IsConnectComputer
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click

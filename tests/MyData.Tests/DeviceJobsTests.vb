@@ -66,9 +66,19 @@ Public Class DeviceJobsTests
 
     <Fact>
     Public Sub StartModeDialog_WaitsForBothOfTheLoggersValues()
+        frmmodule.ModbusHlp = h : frmmodule.cfg = New Config
+        ' With no link, OK tells the user to connect the logger.
+        Using f As New frmSetStart
+            f.Show()
+            Dim told As String = Nothing
+            PrintJobsTests.Answering(Sub() CanvasJobsTests.Friendly(Of Button)(f, "OK_Button").PerformClick(), Sub(d)
+                                                                                                            told = d.Text : d.Close()
+                                                                                                        End Sub)
+            Assert.Equal(LanManage.Ins.GetString("提示"), told)
+            f.Close()
+        End Using
         link.Replies(10) = HelperTests.Frame(10, 0, 0, 90)
         h.CurrHelper = link
-        frmmodule.ModbusHlp = h : frmmodule.cfg = New Config
         Using f As New frmSetStart
             f.Show()
             Dim ok = CanvasJobsTests.Friendly(Of Button)(f, "OK_Button"), delay = CanvasJobsTests.Friendly(Of NumericUpDown)(f, "nudDelay")
