@@ -36,7 +36,7 @@ Public Module CanvasModule
         Public color As Color
         Sub New(ByVal i As Integer, ByVal s As String)
             index = i
-            Me.value = s
+            Me.str = s
         End Sub
     End Structure
 
