@@ -131,14 +131,16 @@ Public Class ChannelList
                 Dim ncolor As Color = Canvas.GetFanColor(Me.BackColor)
                 Dim innerrect As Rectangle = New Rectangle(0, 0, Me.Width - 4, Me.Height - 4)
                 Dim tpath As Drawing2D.GraphicsPath = GetRoundedRectPath(innerrect, round)
-                g.FillPath(New SolidBrush(Me.InnerColor), tpath)
-                Using sf As New StringFormat
+                Using fillBrush As New SolidBrush(Me.InnerColor)
+                    g.FillPath(fillBrush, tpath)
+                End Using
+                Using sf As New StringFormat, txtBrush As New SolidBrush(ncolor)
                     sf.LineAlignment = StringAlignment.Center
                     sf.Trimming = StringTrimming.EllipsisCharacter
                     sf.FormatFlags = StringFormatFlags.LineLimit
                     ' Pixel offset of the view, e.g. TotalHeight 1000, Height 300, Value 50 give
                     ' dy 350, startIndex 14 and a first row at Y 0 with RowHeight 25.
-                    Dim dy As Single = (scl.TotalHeight - Me.Height) * scl.Value / 100
+                    Dim dy As Single = Math.Max(0, (scl.TotalHeight - Me.Height) * scl.Value / 100)
                     startIndex = Math.Max(0, dy \ RowHeight)
                     ' Width leaves room for the scroll bar so text never runs under it.
                     Dim def As New Rectangle(0, startIndex * RowHeight - dy, img.Width - scl.DisRect.Width - 3, RowHeight)
@@ -160,7 +162,9 @@ Public Class ChannelList
                             rect1.Width -= 2
                             rect1.Height -= 2
                             rect1.Offset(1, 1)
-                            g.FillRectangle(New SolidBrush(drow.BackColor), rect1)
+                            Using swatchBrush As New SolidBrush(drow.BackColor)
+                                g.FillRectangle(swatchBrush, rect1)
+                            End Using
                             drow.ColorRect = rect1
 
                             ' Text moves right 20 px to clear the swatch.
@@ -168,12 +172,14 @@ Public Class ChannelList
                             rows.Width -= 20
                             rows.Y += 1
                             If drow.Selected = True Then
-                                g.DrawString(drow.Text, New Font(Me.Font.Name, Me.Font.Size + 3, FontStyle.Bold), New SolidBrush(ncolor), rows, sf)
+                                Using boldFont As New Font(Me.Font.Name, Me.Font.Size + 3, FontStyle.Bold)
+                                    g.DrawString(drow.Text, boldFont, txtBrush, rows, sf)
+                                End Using
                             Else
-                                g.DrawString(drow.Text, Me.Font, New SolidBrush(ncolor), rows, sf)
+                                g.DrawString(drow.Text, Me.Font, txtBrush, rows, sf)
                             End If
                         Else
-                            g.DrawString(drow.Text, Me.Font, New SolidBrush(ncolor), drow.Rect, sf)
+                            g.DrawString(drow.Text, Me.Font, txtBrush, drow.Rect, sf)
                         End If
                         def.Y += RowHeight
                         endIndex = i
@@ -184,9 +190,12 @@ Public Class ChannelList
                         End If
                     Next
                 End Using
-                g.DrawPath(New Pen(CellBorderColor), tpath)
+                Using borderPen As New Pen(CellBorderColor)
+                    g.DrawPath(borderPen, tpath)
+                End Using
                 scl.Draw(g)
                 innerrect.Offset(4, 4)
+                tpath.Dispose()
                 tpath = GetRoundedRectPath(innerrect, round)
                 ' The gradient is painted directly 4 px down and right, then the bitmap is drawn
                 ' over it at 0,0. Only its bottom and right edges stay visible, so this order must
@@ -197,6 +206,7 @@ Public Class ChannelList
                     path.SurroundColors = {Color.LightGray}
                     e.Graphics.FillPath(path, tpath)
                 End Using
+                tpath.Dispose()
             End Using
             e.Graphics.DrawImage(img, Point.Empty)
         End Using
@@ -428,7 +438,9 @@ Public Class CheckBoxRendererEx
             If CheckImg IsNot Nothing Then
                 g.DrawImage(CheckImg, innerrect, New Rectangle(Point.Empty, CheckImg.Size), GraphicsUnit.Pixel)
             Else
-                g.DrawRectangle(New Pen(BorderColor, BorderWidth), innerrect)
+                Using bp As New Pen(BorderColor, BorderWidth)
+                    g.DrawRectangle(bp, innerrect)
+                End Using
                 Using p As New Pen(InnerColor, InnerWidth)
                     p.Alignment = Drawing2D.PenAlignment.Center
                     p.StartCap = Drawing2D.LineCap.Triangle
@@ -440,7 +452,9 @@ Public Class CheckBoxRendererEx
             If UnCheckImg IsNot Nothing Then
                 g.DrawImage(UnCheckImg, innerrect, New Rectangle(Point.Empty, UnCheckImg.Size), GraphicsUnit.Pixel)
             Else
-                g.DrawRectangle(New Pen(BorderColor, BorderWidth), innerrect)
+                Using bp As New Pen(BorderColor, BorderWidth)
+                    g.DrawRectangle(bp, innerrect)
+                End Using
             End If
         End If
         innerrect.Inflate(New Size(4, 4))
