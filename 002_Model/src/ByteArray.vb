@@ -100,9 +100,9 @@ Public Class ByteArray
     End Function
     Public Function ReadInt(len As Integer) As Integer
         Dim buf(3) As Byte
-        ' The len bytes (1 to 4) fill the end of the buffer, so in big-endian the high bytes are
-        ' zero; e.g. len 2 reading 01 02 gives 258.
-        Me.Read(buf, buf.Length - len, len)
+        ' The len bytes (1 to 4) fill the end of the buffer in big-endian and the start in
+        ' little-endian, so the high bytes are zero; e.g. big-endian len 2 reading 01 02 gives 258.
+        Me.Read(buf, If(Me.Endian = endianEnum.bigEndian, buf.Length - len, 0), len)
         If Me.Endian = endianEnum.bigEndian Then
             Array.Reverse(buf)
         End If
