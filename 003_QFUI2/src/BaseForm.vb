@@ -197,7 +197,9 @@ Public Class BaseForm
             b.Dispose()
             Dim rt As Rectangle = New Rectangle(0, 0, Me.Width, _TitleHeight)
             ' Lightens the title strip with translucent white, _TitleHeight pixels tall.
-            g.FillRectangle(New SolidBrush(Color.FromArgb(150, 255, 255, 255)), rt)
+            Using tb As New SolidBrush(Color.FromArgb(150, 255, 255, 255))
+                g.FillRectangle(tb, rt)
+            End Using
         End If
 
         Dim cp As Pen = New Pen(FormColor, 1)
@@ -213,13 +215,17 @@ Public Class BaseForm
             rp.Dispose()
         End If
 
+        cp.Dispose()
+
         ' Buttons are drawn before the icon and title, over the background and border.
         DrawSYSButton(g)
         '根据上面的设置，绘制到画布backimg上面
 
         g.DrawIcon(Icon, New Rectangle(4, 3, 24, 24))
         ' Starts at x=30, just right of the 24-pixel icon drawn at x=4.
-        g.DrawString(Text, New Font(Me.Font.Name, 11, FontStyle.Bold), New SolidBrush(FormColor), 30, 8)
+        Using tf As New Font(Me.Font.Name, 11, FontStyle.Bold), tbr As New SolidBrush(FormColor)
+            g.DrawString(Text, tf, tbr, 30, 8)
+        End Using
         g.Dispose()
 
         ' 最后将准备好的画布贴到窗体表面上
@@ -263,16 +269,20 @@ Public Class BaseForm
             Dim RP As GraphicsPath
             ' Round mode uses a fixed 5-pixel arc box for the buttons, independent of RoundRadius.
             RP = GetRoundedRectPath(CloseR, 5)
-            g.DrawPath(New Pen(FormColor), RP)
+            g.DrawPath(br1, RP)
+            RP.Dispose()
             If Me.MaximizeBox Then
                 RP = GetRoundedRectPath(MaxR, 5)
                 g.DrawPath(br1, RP)
+                RP.Dispose()
             End If
             If Me.MinimizeBox Then
                 RP = GetRoundedRectPath(MinR, 5)
                 g.DrawPath(br1, RP)
+                RP.Dispose()
             End If
         End If
+        br1.Dispose()
 
 
         Dim LBR As LinearGradientBrush
@@ -289,6 +299,7 @@ Public Class BaseForm
                         Dim RP As GraphicsPath
                         RP = GetRoundedRectPath(MinR, 5)
                         g.FillPath(LBR, RP)
+                        RP.Dispose()
                     End If
                 End If
             Case ButtonType.Max
@@ -301,6 +312,7 @@ Public Class BaseForm
                         Dim RP As GraphicsPath
                         RP = GetRoundedRectPath(MaxR, 5)
                         g.FillPath(LBR, RP)
+                        RP.Dispose()
                     End If
                 End If
             Case ButtonType.Close
@@ -312,8 +324,13 @@ Public Class BaseForm
                     Dim RP As GraphicsPath
                     RP = GetRoundedRectPath(CloseR, 5)
                     g.FillPath(LBR, RP)
+                    RP.Dispose()
                 End If
         End Select
+        If LBR IsNot Nothing Then
+            LBR.Dispose()
+            LBR = Nothing
+        End If
 
         Dim C1 As Color = Color.FromArgb((255 - FormColor.R) * 0.7 + FormColor.R,
                                   (255 - FormColor.G) * 0.7 + FormColor.G,
@@ -331,6 +348,7 @@ Public Class BaseForm
                         Dim RP As GraphicsPath
                         RP = GetRoundedRectPath(MinR, 5)
                         g.FillPath(LBR, RP)
+                        RP.Dispose()
                     End If
                 End If
             Case ButtonType.Max
@@ -343,6 +361,7 @@ Public Class BaseForm
                         Dim RP As GraphicsPath
                         RP = GetRoundedRectPath(MaxR, 5)
                         g.FillPath(LBR, RP)
+                        RP.Dispose()
                     End If
                 End If
             Case ButtonType.Close
@@ -354,8 +373,10 @@ Public Class BaseForm
                     Dim RP As GraphicsPath
                     RP = GetRoundedRectPath(CloseR, 5)
                     g.FillPath(LBR, RP)
+                    RP.Dispose()
                 End If
         End Select
+        If LBR IsNot Nothing Then LBR.Dispose()
 
         ' Resetting here makes the pressed look show for a single repaint. The next repaint, such
         ' as a hover change, shows the normal look.
@@ -365,10 +386,12 @@ Public Class BaseForm
         Dim C2 As Color = FormColor
         ' Glyphs are inset 5 pixels. Min is a 3-pixel bar near the bottom, Max a square with a
         ' 3-pixel outline, Close two diagonals.
-        If Me.MinimizeBox Then g.FillRectangle(New SolidBrush(C2), New Rectangle(MinR.Left + 5, MinR.Bottom - 6, MinR.Width - 10, 3))
-        If Me.MaximizeBox Then g.DrawRectangle(New Pen(C2, 3), New Rectangle(MaxR.Left + 5, MaxR.Top + 5, MaxR.Width - 10, MaxR.Height - 10))
-        g.DrawLine(New Pen(FormColor, 3), CloseR.Left + 5, CloseR.Top + 5, CloseR.Right - 5, CloseR.Bottom - 5)
-        g.DrawLine(New Pen(FormColor, 3), CloseR.Right - 5, CloseR.Top + 5, CloseR.Left + 5, CloseR.Bottom - 5)
+        Using gb As New SolidBrush(C2), gp As New Pen(C2, 3)
+            If Me.MinimizeBox Then g.FillRectangle(gb, New Rectangle(MinR.Left + 5, MinR.Bottom - 6, MinR.Width - 10, 3))
+            If Me.MaximizeBox Then g.DrawRectangle(gp, New Rectangle(MaxR.Left + 5, MaxR.Top + 5, MaxR.Width - 10, MaxR.Height - 10))
+            g.DrawLine(gp, CloseR.Left + 5, CloseR.Top + 5, CloseR.Right - 5, CloseR.Bottom - 5)
+            g.DrawLine(gp, CloseR.Right - 5, CloseR.Top + 5, CloseR.Left + 5, CloseR.Bottom - 5)
+        End Using
     End Sub
 
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
@@ -484,6 +507,7 @@ Public Class BaseForm
             Return
         End If
 
+        If e.Button <> MouseButtons.Left Then Return
         ' The action uses the button under the release point.
         If CloseR.Contains(e.X, e.Y) Then
             Close()
@@ -566,8 +590,8 @@ Public Class BaseForm
                     ' edge zones below overrides it.
                     MyBase.WndProc(m)
                     ' LParam packs the screen X in the low word and the screen Y in the high word.
-                    x = (m.LParam.ToInt32 And &HFFFF)
-                    y = (m.LParam.ToInt32 >> 16)
+                    x = CInt((m.LParam.ToInt64 << 48) >> 48)
+                    y = CInt((m.LParam.ToInt64 << 32) >> 48)
                     ' Order matters. The 6-pixel bottom-right corner comes first, then the 2-pixel
                     ' right, bottom, left and top edges. Other corners resolve to a single edge.
                     If x >= Me.Left + Me.Width - 6 And y >= Me.Top + Me.Height - 6 Then
@@ -616,7 +640,6 @@ Public Class BaseForm
         ' The +1 matches SetWindowRegion. The ellipse size is one less than the radius value.
         hRgn = Win32.CreateRoundRectRgn(0, 0, form.Width + 1, form.Height + 1, rgnRadius - 1, rgnRadius - 1)
         Win32.SetWindowRgn(form.Handle, hRgn, True)
-        Win32.DeleteObject(hRgn)
     End Sub
 
     Protected Overrides Sub OnCreateControl()
