@@ -119,67 +119,71 @@ Public Class MetelForm
         If _CloseBox = False Then
             Return
         End If
-        g.DrawRectangle(New Pen(k), Me.CloseR)
+        Using pk As New Pen(k), pk3 As New Pen(k, 3), bw As New SolidBrush(Color.White), bk As New SolidBrush(k)
+            g.DrawRectangle(pk, Me.CloseR)
 
-        ' MinR is placed just left of the maximize button, or of the close button when there is no
-        ' maximize button. Its X is only set here during a paint.
-        If Me.MaximizeBox = True Then
-            Me.MinR.X = Me.MaxR.Left - Me.MinR.Width
-        Else
-            Me.MinR.X = Me.CloseR.Left - Me.MinR.Width
-        End If
+            ' MinR is placed just left of the maximize button, or of the close button when there is
+            ' no maximize button. Its X is only set here during a paint.
+            If Me.MaximizeBox = True Then
+                Me.MinR.X = Me.MaxR.Left - Me.MinR.Width
+            Else
+                Me.MinR.X = Me.CloseR.Left - Me.MinR.Width
+            End If
 
-        If MaximizeBox = True Then
-            g.DrawRectangle(New Pen(k), Me.MaxR)
-        End If
-        If MinimizeBox = True Then
-            g.DrawRectangle(New Pen(k), Me.MinR)
-        End If
+            If MaximizeBox = True Then
+                g.DrawRectangle(pk, Me.MaxR)
+            End If
+            If MinimizeBox = True Then
+                g.DrawRectangle(pk, Me.MinR)
+            End If
 
-        Select Case Me.MoveBT
-            Case ButtonType.Min
-                If MinimizeBox = True Then
-                    g.FillRectangle(New SolidBrush(Color.White), New Rectangle(Me.MinR.X + 1, Me.MinR.Y + 1, Me.MinR.Width - 2, Me.MinR.Height - 2))
-                End If
-            Case ButtonType.Max
-                If MaximizeBox Then
-                    g.FillRectangle(New SolidBrush(Color.White), New Rectangle(Me.MaxR.X + 1, Me.MaxR.Y + 1, Me.MaxR.Width - 2, Me.MaxR.Height - 2))
-                End If
-                Exit Select
-            Case ButtonType.Close
-                g.FillRectangle(New SolidBrush(Color.White), New Rectangle(Me.CloseR.X + 1, Me.CloseR.Y + 1, Me.CloseR.Width - 2, Me.CloseR.Height - 2))
-                Exit Select
-        End Select
+            Select Case Me.MoveBT
+                Case ButtonType.Min
+                    If MinimizeBox = True Then
+                        g.FillRectangle(bw, New Rectangle(Me.MinR.X + 1, Me.MinR.Y + 1, Me.MinR.Width - 2, Me.MinR.Height - 2))
+                    End If
+                Case ButtonType.Max
+                    If MaximizeBox Then
+                        g.FillRectangle(bw, New Rectangle(Me.MaxR.X + 1, Me.MaxR.Y + 1, Me.MaxR.Width - 2, Me.MaxR.Height - 2))
+                    End If
+                    Exit Select
+                Case ButtonType.Close
+                    g.FillRectangle(bw, New Rectangle(Me.CloseR.X + 1, Me.CloseR.Y + 1, Me.CloseR.Width - 2, Me.CloseR.Height - 2))
+                    Exit Select
+            End Select
 
-        ' This moves ForeColor 70% of the way toward white. For example, (55,55,55) gives
-        ' (195,195,195).
-        Dim Lig As Color = Color.FromArgb(CInt((255 - Me.ForeColor.R) * 0.7 + Me.ForeColor.R), CInt((255 - Me.ForeColor.G) * 0.7 + Me.ForeColor.G), CInt((255 - Me.ForeColor.B) * 0.7 + Me.ForeColor.B))
-        Select Case Me.ClickBT
-            Case ButtonType.Min
-                If MinimizeBox = True Then
-                    g.FillRectangle(New SolidBrush(Lig), New Rectangle(Me.MinR.X + 1, Me.MinR.Y + 1, Me.MinR.Width - 2, Me.MinR.Height - 2))
-                End If
-            Case ButtonType.Max
-                If MaximizeBox Then
-                    g.FillRectangle(New SolidBrush(Lig), New Rectangle(Me.MaxR.X + 1, Me.MaxR.Y + 1, Me.MaxR.Width - 2, Me.MaxR.Height - 2))
-                End If
+            ' This moves ForeColor 70% of the way toward white. For example, (55,55,55) gives
+            ' (195,195,195).
+            Dim Lig As Color = Color.FromArgb(CInt((255 - Me.ForeColor.R) * 0.7 + Me.ForeColor.R), CInt((255 - Me.ForeColor.G) * 0.7 + Me.ForeColor.G), CInt((255 - Me.ForeColor.B) * 0.7 + Me.ForeColor.B))
+            Using bl As New SolidBrush(Lig)
+                Select Case Me.ClickBT
+                    Case ButtonType.Min
+                        If MinimizeBox = True Then
+                            g.FillRectangle(bl, New Rectangle(Me.MinR.X + 1, Me.MinR.Y + 1, Me.MinR.Width - 2, Me.MinR.Height - 2))
+                        End If
+                    Case ButtonType.Max
+                        If MaximizeBox Then
+                            g.FillRectangle(bl, New Rectangle(Me.MaxR.X + 1, Me.MaxR.Y + 1, Me.MaxR.Width - 2, Me.MaxR.Height - 2))
+                        End If
 
-            Case ButtonType.Close
-                g.FillRectangle(New SolidBrush(Lig), New Rectangle(Me.CloseR.X + 1, Me.CloseR.Y + 1, Me.CloseR.Width - 2, Me.CloseR.Height - 2))
+                    Case ButtonType.Close
+                        g.FillRectangle(bl, New Rectangle(Me.CloseR.X + 1, Me.CloseR.Y + 1, Me.CloseR.Width - 2, Me.CloseR.Height - 2))
 
-        End Select
-        ' The pressed state is cleared once it has been drawn, so it shows for one paint only and
-        ' later paints show hover alone.
-        Me.ClickBT = ButtonType.None
+                End Select
+            End Using
+            ' The pressed state is cleared once it has been drawn, so it shows for one paint only
+            ' and later paints show hover alone.
+            Me.ClickBT = ButtonType.None
 
-        If MinimizeBox Then
-            g.FillRectangle(New SolidBrush(k), New Rectangle(Me.MinR.Left + 5, Me.MinR.Bottom - 6, Me.MinR.Width - 10, 3))
-        End If
-        If MaximizeBox Then
-            g.DrawRectangle(New Pen(k, 3), New Rectangle(Me.MaxR.Left + 5, Me.MaxR.Top + 5, Me.MaxR.Width - 10, Me.MaxR.Height - 10))
-        End If
-        g.DrawLine(New Pen(k, 3), Me.CloseR.Left + 5, Me.CloseR.Top + 5, Me.CloseR.Right - 5, Me.CloseR.Bottom - 5)
-        g.DrawLine(New Pen(k, 3), Me.CloseR.Right - 5, Me.CloseR.Top + 5, Me.CloseR.Left + 5, Me.CloseR.Bottom - 5)
+            If MinimizeBox Then
+                g.FillRectangle(bk, New Rectangle(Me.MinR.Left + 5, Me.MinR.Bottom - 6, Me.MinR.Width - 10, 3))
+            End If
+            If MaximizeBox Then
+                g.DrawRectangle(pk3, New Rectangle(Me.MaxR.Left + 5, Me.MaxR.Top + 5, Me.MaxR.Width - 10, Me.MaxR.Height - 10))
+            End If
+            g.DrawLine(pk3, Me.CloseR.Left + 5, Me.CloseR.Top + 5, Me.CloseR.Right - 5, Me.CloseR.Bottom - 5)
+            g.DrawLine(pk3, Me.CloseR.Right - 5, Me.CloseR.Top + 5, Me.CloseR.Left + 5, Me.CloseR.Bottom - 5)
+        End Using
 
     End Sub
 
@@ -252,6 +256,9 @@ Public Class MetelForm
             Return
         End If
 
+        If e.Button <> Windows.Forms.MouseButtons.Left Then
+            Return
+        End If
         ' The buttons are tested in the order Close, Max, Min, the same order OnMouseMove uses for
         ' hover.
         If Me.CloseR.Contains(e.X, e.Y) Then
@@ -333,8 +340,8 @@ Public Class MetelForm
                     ' WM_NCHITTEST packs screen coordinates into LParam, x in the low word and y
                     ' in the high word, so they are compared with Left and Top rather than client
                     ' positions.
-                    x = m.LParam.ToInt32() And &HFFFF
-                    y = m.LParam.ToInt32() >> 16
+                    x = CInt((m.LParam.ToInt64 << 48) >> 48)
+                    y = CInt((m.LParam.ToInt64 << 32) >> 48)
 
                     ' The corner is tested before the single edges so the bottom-right 6-pixel
                     ' square resizes both ways (HTBOTTOMRIGHT).
@@ -420,17 +427,23 @@ Public Class MetelForm
 
     Public Sub InitBackImg()
         ' A Width or Height of 0 makes the Bitmap constructor throw.
+        Dim oldImg As Bitmap = Me._BackImage
         Me._BackImage = New Bitmap(Me.Width, Me.Height)
+        If oldImg IsNot Nothing Then oldImg.Dispose()
         Using g As Graphics = Graphics.FromImage(Me._BackImage)
-            Using bsh As New TextureBrush(My.Resources.bg1)
+            Using img As Bitmap = My.Resources.bg1, bsh As New TextureBrush(img)
                 g.FillRectangle(bsh, New Rectangle(0, 0, Me.Width, Me.Height))
             End Using
 
             ' Width - 1 and Height - 1 are used because DrawRectangle covers width + 1 pixels, so
             ' this keeps the 1-pixel border inside the bitmap.
-            g.DrawRectangle(New Pen(Color.FromArgb(129, 129, 129)), New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            Using pb As New Pen(Color.FromArgb(129, 129, 129))
+                g.DrawRectangle(pb, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            End Using
             ' This draws a lighter highlight line on row 1, just inside the top border.
-            g.DrawLine(New Pen(Color.FromArgb(191, 191, 191)), 1, 1, Me.Width - 2, 1)
+            Using ph As New Pen(Color.FromArgb(191, 191, 191))
+                g.DrawLine(ph, 1, 1, Me.Width - 2, 1)
+            End Using
         End Using
     End Sub
 End Class
