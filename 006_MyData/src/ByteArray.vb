@@ -109,10 +109,10 @@ Public Class ByteArray
        ''' 返回一个整形根据传入的字节数长度
        ''' </summary>
        Public Function ReadInt(ByVal len As Integer) As Integer
-           ' len must be 1 to 4. The bytes fill the tail of a zeroed four-byte buffer, so in
-           ' big-endian mode reading 01 02 with len 2 gives 258.
+           ' len must be 1 to 4. In big-endian mode the bytes fill the tail of a zeroed four-byte
+           ' buffer, so reading 01 02 with len 2 gives 258; otherwise they fill its head.
            Dim br() As Byte = New Byte(3) {}
-           Read(br, br.Length - len, len)
+           Read(br, If(Endian = endianEnum.bigEndian, br.Length - len, 0), len)
            If Endian = endianEnum.bigEndian Then Array.Reverse(br)
            Return BitConverter.ToInt32(br, 0)
        End Function
@@ -180,7 +180,7 @@ Public Class ByteArray
        Public Shared Function GetThreeByte(ByVal interval As Integer, ByVal Endian As endianEnum) As Byte()
            Dim br() As Byte = BitConverter.GetBytes(interval)
            If Endian = endianEnum.bigEndian Then Array.Reverse(br)
-           Return New Byte() {br(1), br(2), br(3)}
+           Return If(Endian = endianEnum.bigEndian, New Byte() {br(1), br(2), br(3)}, New Byte() {br(0), br(1), br(2)})
        End Function
 
 #Region "读取三个字节"
