@@ -111,33 +111,34 @@ Public Class cDevice
         ' Any drawing error is swallowed, so painting never throws.
         Try
             gr.SmoothingMode = Drawing2D.SmoothingMode.HighSpeed
-            Dim pener As Pen = New Pen(ForeColor)
-            Dim br As SolidBrush = New SolidBrush(ForeColor)
+            Using pener As Pen = New Pen(ForeColor), br As SolidBrush = New SolidBrush(ForeColor)
+                ' The body is 70 px wide per zone, capped at the control width minus 70. Example: 6
+                ' zones at width 778 give 420 px, centred in rect at X = (758 - 420) \ 2 + 30 = 199.
+                Dim Width As Integer = Math.Min(Me.Width - 70, 70 * _zonenumber)
+                Dim pos As Point = New Point((rect.Width - Width) \ 2, (rect.Height - 150) \ 2)
+                Dim rectfangle As Rectangle = New Rectangle(pos.X + 30, pos.Y + 30, Width, 130)
+                gr.DrawRectangle(pener, rectfangle)
+                gr.DrawRectangle(pener, New Rectangle(rectfangle.X + 25, rectfangle.Bottom, rectfangle.Width - 50, 25))
+                gr.DrawLines(pener, New Point() {New Point(rectfangle.X + 25, rectfangle.Top),
+                                                 New Point(rectfangle.X + 50, rectfangle.Top - 25),
+                                                 New Point(rectfangle.Right - 50, rectfangle.Top - 25),
+                                                New Point(rectfangle.Right - 25, rectfangle.Top)})
+                ' The zone partition sits at 70% of the body height, which is 91 px down in the 130
+                ' px body.
+                Dim height As Single = rectfangle.Height * 0.7
 
-            ' The body is 70 px wide per zone, capped at the control width minus 70. Example: 6
-            ' zones at width 778 give 420 px, centred in rect at X = (758 - 420) \ 2 + 30 = 199.
-            Dim Width As Integer = Math.Min(Me.Width - 70, 70 * _zonenumber)
-            Dim pos As Point = New Point((rect.Width - Width) \ 2, (rect.Height - 150) \ 2)
-            Dim rectfangle As Rectangle = New Rectangle(pos.X + 30, pos.Y + 30, Width, 130)
-            gr.DrawRectangle(pener, rectfangle)
-            gr.DrawRectangle(pener, New Rectangle(rectfangle.X + 25, rectfangle.Bottom, rectfangle.Width - 50, 25))
-            gr.DrawLines(pener, New Point() {New Point(rectfangle.X + 25, rectfangle.Top),
-                                             New Point(rectfangle.X + 50, rectfangle.Top - 25),
-                                             New Point(rectfangle.Right - 50, rectfangle.Top - 25),
-                                            New Point(rectfangle.Right - 25, rectfangle.Top)})
-            ' The zone partition sits at 70% of the body height, which is 91 px down in the 130 px
-            ' body.
-            Dim height As Single = rectfangle.Height * 0.7
-
-            '画温区隔板
-            gr.DrawArc(pener, New RectangleF(rectfangle.X + 2, rectfangle.Top + height - 4, 8, 8), 90, 180)
-            gr.DrawArc(pener, New RectangleF(rectfangle.Right - 10, rectfangle.Top + height - 4, 8, 8), 270, 180)
-            pener.DashStyle = Drawing2D.DashStyle.Dash
-            gr.DrawLine(pener, rectfangle.X + 6, rectfangle.Top + height - 4, rectfangle.Right - 6, rectfangle.Top + height - 4)
-            gr.DrawLine(pener, rectfangle.X + 6, rectfangle.Top + height + 4, rectfangle.Right - 6, rectfangle.Top + height + 4)
-            gr.FillEllipse(br, New RectangleF(rectfangle.X + 3, rectfangle.Top + height - 3, 6, 6))
-            gr.FillEllipse(br, New RectangleF(rectfangle.Right - 9, rectfangle.Top + height - 3, 6, 6))
-            gr.DrawImage(My.Resources.led, rectfangle.Right - 15, rectfangle.Top - My.Resources.led.Height, My.Resources.led.Width, My.Resources.led.Height)
+                '画温区隔板
+                gr.DrawArc(pener, New RectangleF(rectfangle.X + 2, rectfangle.Top + height - 4, 8, 8), 90, 180)
+                gr.DrawArc(pener, New RectangleF(rectfangle.Right - 10, rectfangle.Top + height - 4, 8, 8), 270, 180)
+                pener.DashStyle = Drawing2D.DashStyle.Dash
+                gr.DrawLine(pener, rectfangle.X + 6, rectfangle.Top + height - 4, rectfangle.Right - 6, rectfangle.Top + height - 4)
+                gr.DrawLine(pener, rectfangle.X + 6, rectfangle.Top + height + 4, rectfangle.Right - 6, rectfangle.Top + height + 4)
+                gr.FillEllipse(br, New RectangleF(rectfangle.X + 3, rectfangle.Top + height - 3, 6, 6))
+                gr.FillEllipse(br, New RectangleF(rectfangle.Right - 9, rectfangle.Top + height - 3, 6, 6))
+                Using led As Image = My.Resources.led
+                    gr.DrawImage(led, rectfangle.Right - 15, rectfangle.Top - led.Height, led.Width, led.Height)
+                End Using
+            End Using
         Catch ex As Exception
         End Try
 
