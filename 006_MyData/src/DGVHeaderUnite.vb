@@ -141,7 +141,9 @@ Public Class DGVHeaderUnite
                                     cellArgs.Graphics.DrawLine(backPen, New Point(r.Left - 2, rc.Top + col1Height + 3), New Point(r.Left - 2, rc.Bottom - 4))
                                     cellArgs.Graphics.DrawLine(gridLinePen, New Point(r.Left - 1, rc.Top + col1Height + 3), New Point(r.Left - 1, rc.Bottom - 1 - 4))
                                 End If
-                                cellArgs.Graphics.DrawString(valueList(i).ToString(), cellArgs.CellStyle.Font, New SolidBrush(cellArgs.CellStyle.ForeColor), CType(r, RectangleF), sf)
+                                Using textBrush As New SolidBrush(cellArgs.CellStyle.ForeColor)
+                                    cellArgs.Graphics.DrawString(valueList(i).ToString(), cellArgs.CellStyle.Font, textBrush, CType(r, RectangleF), sf)
+                                End Using
                             Next
                         End Using
                     End Using
