@@ -25,6 +25,7 @@ Public Class NewHid_9326_dll
     ''' The receive loop runs while this is 0, and CloseHid sets it to 1 to end the loop.
     ''' </summary>
     Dim m_bStop As Integer
+    Dim recvThread As Threading.Thread
 #Region "dll引入"
     Friend Const GENERIC_READ As UInteger = &H80000000UI   '定义文件操作的类型，读/写文件等
     Friend Const GENERIC_WRITE As UInteger = &H40000000UI
@@ -143,25 +144,29 @@ Public Class NewHid_9326_dll
 
                 '获取设备路径，第一个DWORD是缓存长度
                 Dim detailDataBuffer As IntPtr = Marshal.AllocHGlobal(buff)
-                Dim cbSize As Integer = Marshal.SizeOf(GetType(win32_2.SP_DEVICE_INTERFACE_DETAIL_DATA))
-                Dim detailData As New win32_2.SP_DEVICE_INTERFACE_DETAIL_DATA()
-                detailData.cbSize = cbSize
-                Marshal.StructureToPtr(detailData, detailDataBuffer, False)
+                Try
+                    Dim cbSize As Integer = Marshal.SizeOf(GetType(win32_2.SP_DEVICE_INTERFACE_DETAIL_DATA))
+                    Dim detailData As New win32_2.SP_DEVICE_INTERFACE_DETAIL_DATA()
+                    detailData.cbSize = cbSize
+                    Marshal.StructureToPtr(detailData, detailDataBuffer, False)
 
-                result = win32_2.SetupDiGetDeviceInterfaceDetail(hDevInfo, mInterface, detailDataBuffer, buff, buff, mdevData)
-                ' The loop ends on the first failed call, which happens once NumIndex passes the
-                ' last interface.
-                If False = result Then
-                    Exit While
-                End If
+                    result = win32_2.SetupDiGetDeviceInterfaceDetail(hDevInfo, mInterface, detailDataBuffer, buff, buff, mdevData)
+                    ' The loop ends on the first failed call, which happens once NumIndex passes
+                    ' the last interface.
+                    If False = result Then
+                        Exit While
+                    End If
 
-                ' The path text starts right after the 4-byte cbSize field at the head of the
-                ' detail buffer.
-                Dim pdevPath As IntPtr = New IntPtr(detailDataBuffer.ToInt32 + 4)
+                    ' The path text starts right after the 4-byte cbSize field at the head of the
+                    ' detail buffer.
+                    Dim pdevPath As IntPtr = New IntPtr(detailDataBuffer.ToInt32 + 4)
 
 
-                Dim str As String = Marshal.PtrToStringAuto(pdevPath)
-                didd.Add(str)
+                    Dim str As String = Marshal.PtrToStringAuto(pdevPath)
+                    didd.Add(str)
+                Finally
+                    Marshal.FreeHGlobal(detailDataBuffer)
+                End Try
             End While
         Catch ex As Exception
         Finally
@@ -202,6 +207,8 @@ Public Class NewHid_9326_dll
                 Dim t As New Threading.Thread(AddressOf Recv)
                 ' As a background thread it does not keep the process alive after the forms close.
                 t.IsBackground = True
+                m_bStop = 0
+                recvThread = t
                 t.Start()
 
                 Return True
@@ -235,8 +242,6 @@ Public Class NewHid_9326_dll
             Console.WriteLine(("CH9326InitThreadData Error"))
             Return
         End If
-
-        m_bStop = 0
 
         While 0 = m_bStop
             ' Len goes in as the buffer size (1024) and comes back as the count read. It is reset
@@ -298,19 +303,23 @@ Public Class NewHid_9326_dll
         Catch
             Return False
         Finally
-
+            evtSend.Close()
         End Try
         Return True
     End Function
     ''' <summary>
-    ''' The stop flag is set first so the receive loop ends on its next pass, then the device is
-    ''' closed. A second call does not touch the device, because the handle is already -1.
+    ''' The stop flag is set first so the receive loop ends on its next pass, and once the receive
+    ''' thread has ended the device is closed. A second call does not touch the device, because
+    ''' the handle is already -1.
     ''' </summary>
     Public Sub CloseHid()
 
 
         Try
             m_bStop = 1
+            If recvThread IsNot Nothing AndAlso recvThread IsNot Thread.CurrentThread Then
+                recvThread.Join()
+            End If
             '关闭设备，注意需要在线程解除等待后，可以在线程退出时关闭设备（比较安全）
             If HidHandle <> -1 Then
                 CH9326CloseDevice(HidHandle)
