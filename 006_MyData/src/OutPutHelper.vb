@@ -10,13 +10,14 @@ Public Class OutPutHelper
     ''' saves it, then deletes the image. Errors only show a message box.
     ''' </summary>
     Public Shared Sub SavetoDoc(FileName As String, frm As frmCanvas)
+        Dim word As Microsoft.Office.Interop.Word.Application = Nothing
         Try
             Dim p As New printer(frm)
             p.init()
             p.PrintTobmp(My.Application.Info.DirectoryPath & "\t.jpg")
 
 
-            Dim word As New Microsoft.Office.Interop.Word.Application
+            word = New Microsoft.Office.Interop.Word.Application
             Dim WordDocument As Word.Document
             Dim obj = System.Reflection.Missing.Value
             WordDocument = word.Documents.Add(obj, obj, obj, obj)
@@ -44,11 +45,19 @@ Public Class OutPutHelper
             WordDocument.SaveAs(FileName, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj, obj)
             WordDocument.Close(obj, obj, obj)
             word.Quit(obj, obj, obj)
+            word = Nothing
             My.Computer.FileSystem.DeleteFile(My.Application.Info.DirectoryPath & "\t.jpg")
             MessageBox.Show(LanManage.Ins.GetString("Word文件保存成功"), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
         Catch ex As Exception
+            If word IsNot Nothing Then
+                Try
+                    word.Quit(False, System.Reflection.Missing.Value, System.Reflection.Missing.Value)
+                Catch
+                End Try
+            End If
+            If IO.File.Exists(My.Application.Info.DirectoryPath & "\t.jpg") Then My.Computer.FileSystem.DeleteFile(My.Application.Info.DirectoryPath & "\t.jpg")
             MessageBox.Show(ex.Message.ToString, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
@@ -56,13 +65,16 @@ Public Class OutPutHelper
     Public Shared Sub SaveToPdf(fl As String, frm As frmCanvas)
 
         Dim document As New Document()
+        Dim tmpfile As String = Nothing
+        Dim fs As System.IO.FileStream = Nothing
+        Dim ok As Boolean = False
         Try
             Dim p As New printer(frm)
             p.init()
 
             ' A random name keeps the temporary image from colliding with other files in the
             ' application folder.
-            Dim tmpfile = IO.Path.GetRandomFileName()
+            tmpfile = IO.Path.GetRandomFileName()
             p.PrintTobmp(My.Application.Info.DirectoryPath & "\" & tmpfile)
             document.SetPageSize(New iTextSharp.text.Rectangle(0, 0, 665, 495))
 
@@ -72,7 +84,8 @@ Public Class OutPutHelper
             document.SetPageSize(New iTextSharp.text.Rectangle(0, 0, 842, 1000))
 
             document.SetPageSize(New iTextSharp.text.Rectangle(0, 0, 1169, 827))
-            PdfWriter.GetInstance(document, New System.IO.FileStream(fl, IO.FileMode.Create))
+            fs = New System.IO.FileStream(fl, IO.FileMode.Create)
+            PdfWriter.GetInstance(document, fs)
             Dim img As iTextSharp.text.Image
 
             img = iTextSharp.text.Image.GetInstance(My.Application.Info.DirectoryPath & "\" & tmpfile)
@@ -89,14 +102,22 @@ Public Class OutPutHelper
             ' The image was already read into memory, so the file can go before the document
             ' closes.
             My.Computer.FileSystem.DeleteFile(My.Application.Info.DirectoryPath & "\" & tmpfile)
+            ok = True
             MessageBox.Show(LanManage.Ins.GetString("PDF文档保存成功"), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch de As DocumentException
-            Console.Error.WriteLine(de.Message)
+            MessageBox.Show(de.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ioe As System.IO.IOException
-            Console.Error.WriteLine(ioe.Message)
+            MessageBox.Show(ioe.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             document.Close()
+            If Not ok Then
+                If fs IsNot Nothing Then
+                    fs.Close()
+                    If IO.File.Exists(fl) Then IO.File.Delete(fl)
+                End If
+                If tmpfile IsNot Nothing AndAlso IO.File.Exists(My.Application.Info.DirectoryPath & "\" & tmpfile) Then My.Computer.FileSystem.DeleteFile(My.Application.Info.DirectoryPath & "\" & tmpfile)
+            End If
         End Try
     End Sub
 
