@@ -63,6 +63,7 @@ Module OvenHelper
                 ff = True
             End If
 
+            Dim oldName As String = ov.Name
             ov.Name = frm.cbxSelected.Text
             '通过名称获取当前数据库相同的记录
             If ff Then
@@ -70,6 +71,7 @@ Module OvenHelper
                 '查到有同名数据则提示警告
                 If srcData IsNot Nothing Then
                     If MyDataBase.Select(Of Oven)(frm.cbxSelected.Text) IsNot Nothing Then
+                        ov.Name = oldName
                         MessageBox.Show(LanManage.Ins.GetString("炉子名称已经存在,请换用其它名称"), LanManage.Ins.GetString("提示"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                         ''并返回警告符号
                         Return -1
