@@ -27,7 +27,7 @@ Public Class RegxDigitText
     Public Shared Sub ControlTextChanged(ByVal handle As Integer, ByVal Text As String)
         Dim r = Regex.IsMatch(Text, "^\d*$")
         If Not r Then
-            System.Windows.Forms.SendKeys.Send("Z")
+            System.Windows.Forms.SendKeys.Send("^z")
             Console.WriteLine("undo")
             Return
         End If
