@@ -21,10 +21,10 @@ Partial Public Class frmCanvas
         End Get
     End Property
     ''' <summary>
-    ''' Saves as CSV to the current file when there is no data file. Errors are swallowed, so a
-    ''' close that asks to save still goes ahead.
+    ''' Saves as CSV to the current file when there is no data file. An error is shown and gives
+    ''' False, so a close that asks to save can stay open.
     ''' </summary>
-    Public Sub SaveFile()
+    Public Function SaveFile() As Boolean
         Try
             If CurrDataFile Is Nothing Then
                 HB.SaveToCSV(HB.CurrFileInfo.FullFileName, 1)
@@ -32,9 +32,11 @@ Partial Public Class frmCanvas
                 SaveDataFile()
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
-    End Sub
+        Return True
+    End Function
     Private Sub frmCanvas_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         _CurrentFrm = Nothing
     End Sub
@@ -43,11 +45,9 @@ Partial Public Class frmCanvas
         If HB.CurrFileInfo.LineChanged Then
 
             Dim msg As String = LanManage.Ins.GetString("savefile")
-            ' Only Yes or No is offered, so the user cannot cancel the close here.
+            ' Only Yes or No is offered, so the close stops only when the save fails.
             Dim k As DialogResult = MessageBox.Show(msg, Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If k = DialogResult.Yes Then
-                SaveFile()
-            End If
+            If k = DialogResult.Yes AndAlso Not SaveFile() Then e.Cancel = True
         End If
     End Sub
 

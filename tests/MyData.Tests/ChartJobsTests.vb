@@ -96,6 +96,18 @@ Public Class ChartJobsTests
             Pick(f, "tsmDelLeft")
             Drag(hb, MouseButtons.Left, at, at)
             Assert.Equal(70, hb.Lines(0).Line(0).Y)
+            ' Closing, the save answered Yes, where the CSV can't be written: the error is shown
+            ' and the window stays open.
+            File.Delete(hb.CurrFileInfo.FullFileName)
+            Directory.CreateDirectory(hb.CurrFileInfo.FullFileName)
+            Dim seen As New List(Of Form)
+            PrintJobsTests.Answering(Sub() f.Close(), Sub(d)
+                                                          If seen.Contains(d) Then Return
+                                                          seen.Add(d)
+                                                          If seen.Count = 1 Then d.DialogResult = DialogResult.Yes Else d.Close()
+                                                      End Sub)
+            Assert.Equal(2, seen.Count)
+            Assert.True(f.Visible)
             hb.CurrFileInfo.LineChanged = False
             f.Close()
         End Using
