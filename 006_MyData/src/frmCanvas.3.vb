@@ -79,7 +79,7 @@ Partial Public Class frmCanvas
             ' In comparison mode, the comparison panel layout is applied again after the text
             ' changes.
             Dim SplitShow As Boolean = HB.OM = OpareteModule.AddDuiBiWduFile
-            If SplitShow Then
+            If SplitShow AndAlso Not pnlFileDuiBi.Visible Then
                 Panel3.SetBounds(Panel3.Left + 170, Panel3.Top, Panel3.Width - 170, Panel3.Height)
                 pnlFileDuiBi.Visible = True
                 SplitContainer1.Panel1Collapsed = False
@@ -536,6 +536,7 @@ Partial Public Class frmCanvas
             HB.CalcRealRect()
             HB.Refresh()
         End If
+        f.Dispose()
     End Sub
 
 
