@@ -75,7 +75,7 @@ Partial Public Class frmCanvas
                 Exit Sub
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -258,17 +258,18 @@ Partial Public Class frmCanvas
             Dim maxvalue As Decimal = 0
             Dim minvalue As Decimal = 1000
             For j As Integer = 0 To HB.Lines.Count - 1
-                ' A column is filled only for lines that actually reach point i. colidx therefore
-                ' counts filled cells, not shown lines.
-                If Not HB.Lines.Item(j).Invalid AndAlso HB.Lines.Item(j).Display AndAlso
-                     Not HB.Lines.Item(j).Line Is Nothing AndAlso HB.Lines.Item(j).Line.Length > i Then
+                ' A cell is filled only for lines that actually reach point i. colidx still
+                ' counts shown lines, so each value stays in its own column.
+                If Not HB.Lines.Item(j).Invalid AndAlso HB.Lines.Item(j).Display Then
                     colidx = colidx + 1
-                    row.Cells(colidx).Value = HB.Lines.Item(j).Line(i).Y
-                    If HB.Lines.Item(j).Line(i).Y > maxvalue Then
-                        maxvalue = HB.Lines.Item(j).Line(i).Y
-                    End If
-                    If HB.Lines.Item(j).Line(i).Y < minvalue Then
-                        minvalue = HB.Lines.Item(j).Line(i).Y
+                    If Not HB.Lines.Item(j).Line Is Nothing AndAlso HB.Lines.Item(j).Line.Length > i Then
+                        row.Cells(colidx).Value = HB.Lines.Item(j).Line(i).Y
+                        If HB.Lines.Item(j).Line(i).Y > maxvalue Then
+                            maxvalue = HB.Lines.Item(j).Line(i).Y
+                        End If
+                        If HB.Lines.Item(j).Line(i).Y < minvalue Then
+                            minvalue = HB.Lines.Item(j).Line(i).Y
+                        End If
                     End If
                 End If
             Next
@@ -304,8 +305,8 @@ Partial Public Class frmCanvas
     Private Sub dgvData_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvData.CurrentCellChanged
         If HB.DisplayDataLine Then
             If Not dgvData.CurrentRow Is Nothing Then
-                ' Stores the grid row index plus one.
-                HB.CurrDataP.CurrDataRow = dgvData.CurrentRow.Index + 1
+                ' Stores the grid row index.
+                HB.CurrDataP.CurrDataRow = dgvData.CurrentRow.Index
                 HB.Refresh()
             End If
         End If
@@ -321,7 +322,9 @@ Partial Public Class frmCanvas
         ' Clamps the canvas row into 0 .. RowCount-1 before scrolling and selecting, so a position
         ' past either end selects the first or last row.
         dgvData.FirstDisplayedScrollingRowIndex = Math.Max(0, Math.Min(al.CurrDataRow, dgvData.RowCount - 1))
-        dgvData.SelectedRows(0).Selected = False
+        If dgvData.SelectedRows.Count > 0 Then
+            dgvData.SelectedRows(0).Selected = False
+        End If
         dgvData.Rows(Math.Max(0, Math.Min(al.CurrDataRow, dgvData.RowCount - 1))).Selected = True
 
     End Sub

@@ -95,6 +95,21 @@ Public Class AnalysisJobsTests
         Assert.True(hb.LoadDuiBiFile(New ArrayList From {Jobs.Csv(2), d}, New List(Of Integer) From {0, 1}))
         Assert.Equal({202D, 201D, 245D, 250D}, hb.Lines.Select(Function(l) l.MaxTemp))
         Assert.Equal({0, 1, 2, 3}, hb.Lines.Select(Function(l) CInt(l.Color.R)))
+        ' In the main window, past the CSV's 60 samples the data tab leaves its column empty and
+        ' the spread stays in the last column.
+        Using f = Jobs.StartMain()
+            Dim m = Jobs.Friendly(Of ToolStripMenuItem)(f, "tsmDuiBi")
+            m.Checked = True
+            CanvasJobsTests.Run(f, "tsmDuiBi_Click", m, EventArgs.Empty)
+            For Each fn In {Jobs.Csv(2), Dat(1)}
+                Jobs.Friendly(Of ListView)(f, "lbxFileList").Items.Add(New ListViewItem With {.Tag = fn})
+            Next
+            CanvasJobsTests.Run(f, "LoadDuibiChannel")
+            Jobs.Friendly(Of ListBox)(f, "TDlist").SetSelected(0, True)
+            Dim row = Cells(Jobs.Friendly(Of DataGridView)(f, "dgvData"), 61)
+            Assert.Equal({Nothing, CStr(Jobs.HB(f).Lines(1).Line(61).Y), "0.0"}, row.Skip(1))
+            f.Close()
+        End Using
     End Sub
 
     <Fact>
@@ -147,6 +162,10 @@ Public Class AnalysisJobsTests
             Dim g = Jobs.Friendly(Of DataGridView)(f, "dgvData")
             Assert.Equal(Jobs.HB(f).CurrFileInfo.PointNum, g.Rows.Count)
             Assert.Equal({"2024-05-06 09:00:01", "26.6", "28.6", "2.0"}, Cells(g, 2))
+            ' With the data line shown, the selected row marks its own sample on the chart.
+            Jobs.Friendly(Of CheckBox)(f, "cbxDisplayDataLine").Checked = True
+            g.CurrentCell = g(0, 2)
+            Assert.Equal(2, Jobs.HB(f).CurrDataP.CurrDataRow)
             Dim fn = Path.Combine(Jobs.Dir, "export.csv")
             Jobs.HB(f).SaveToCSV(fn, 1)
             Assert.Equal("2024-05-06,09:00:01,26.6,28.6", File.ReadAllLines(fn)(2))
