@@ -122,6 +122,7 @@ Public Class frmDownload
             Else
                 r.Cells(0).Value = ""
                 r.Cells(1).Value = ""
+                r.Cells(2).Value = ""
             End If
         Next
     End Sub
@@ -191,15 +192,15 @@ Public Class frmDownload
             End If
         Next
 
-        ' If Interval is still zero after polling, no download starts and the buttons stay
-        ' disabled.
+        ' If Interval is still zero after polling, no download starts and the buttons are
+        ' enabled again.
         If frmmodule.ModbusHlp.Interval > 0 Then
             Dim ff = CType(dgvFile.SelectedRows(0).Tag, FileInfo)
             ' The list index is sent as a Byte, so the file must sit in FileInfo at position 0 to
             ' 255, or CByte throws an OverflowException.
             frmmodule.ModbusHlp.Download(CByte(frmmodule.ModbusHlp.FileInfo.IndexOf(ff)))
         Else
-            Me.BeginInvoke(New d(Sub() SetBtnState(False)))
+            Me.BeginInvoke(New d(Sub() SetBtnState(True)))
         End If
     End Sub
 End Class
