@@ -90,8 +90,8 @@ Public Class frmHard
                                lblTime.Text = ""
                                lblInnerTemp.Text = ""
                                lblZhouqi.Text = ""
-                               ' Rows 1 and 3 hold readings, so only those are blanked.
-                               For row = 1 To 3 Step 2
+                               ' The odd rows hold readings, so only those are blanked.
+                               For row = 1 To dgvtemp.Rows.Count - 1 Step 2
                                    With dgvtemp.Rows.Item(row)
                                        For Each cell As DataGridViewCell In .Cells
                                            cell.Value = ""
@@ -259,7 +259,7 @@ Public Class frmHard
         Dim lowper As Integer
         Dim diffper As Single = 10
         Select Case s 'first
-            Case Is >= 4.05F
+            Case Is > 4.04F
                 Return 100
             Case 4.0F To 4.04F
                 lowv = 4.0
@@ -343,7 +343,7 @@ Public Class frmHard
         Dim lowper As Integer
         Dim diffper As Single = 10
         Select Case s 'first
-            Case Is >= 4.2F
+            Case Is > 4.19F
                 Return 100
             Case 4.15F To 4.19F
                 lowv = 4.15F
@@ -387,7 +387,7 @@ Public Class frmHard
                 lowv = 3.71F
                 topv = 3.75F
                 lowper = 10
-            Case 3.55F To 3.7F
+            Case 3.55F To 3.71F
                 lowv = 3.55F
                 topv = 3.7F
                 lowper = 5
@@ -396,7 +396,7 @@ Public Class frmHard
                 topv = 3.55F
                 lowper = 2
                 diffper = 3.0F
-            Case 3.25F To 3.4F
+            Case 3.25F To 3.41F
                 lowv = 3.25F
                 topv = 3.4F
                 lowper = 1
