@@ -12,6 +12,7 @@ Public Class frmTech
     Property CurrChange As Boolean = False
     Private Function SaveTech() As Integer
         Dim item As Tech = CType(cbxGY.SelectedItem, Tech)
+        If item Is Nothing Then Return 0
         ' type 2 means wave mode and 0 means not; UpdateTech reads this back as type = 2.
         item.type = If(cbxWave.Checked, 2, 0)
         ' Val reads the leading number and stops at the first non-numeric character. For example,
@@ -37,10 +38,11 @@ Public Class frmTech
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            Return -1
         End Try
     End Function
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        SaveTech()
+        If SaveTech() = -1 Then Return
         If cbxGY.SelectedItem IsNot Nothing Then
             LoadAllTech(CType(cbxGY.SelectedItem, Tech).Name)
         End If
@@ -207,7 +209,7 @@ Public Class frmTech
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnCreate.Click
         Dim dlg As New frmEditName
         If dlg.ShowDialog = DialogResult.OK Then
-            CreateTech(dlg.TextBox1.Text.Trim)
+            If CreateTech(dlg.TextBox1.Text.Trim) = 0 Then Return
             ClearCurr()
             LoadAllTech(dlg.TextBox1.Text.Trim)
             MessageBox.Show(String.Format("{0}!", LanManage.Ins.GetString("新建工艺成功")), LanManage.Ins.GetString("提示"),
@@ -275,10 +277,15 @@ Public Class frmTech
             Dim techitm As New TechItem(CType(frm.cbxTS.SelectedItem.v, TechStyle))
             Dim currGY As Tech = CType(cbxGY.SelectedItem, Tech)
             If currGY Is Nothing Then
-                currGY = New Tech
+                Dim litm As New ListViewItem
+                litm.Text = LanManage.Ins.GetString(StringValue.GetValue(techitm.Style))
+                litm.Tag = techitm
+                litm.ImageIndex = 0
+                lvtech.Items.Add(litm)
+            Else
+                currGY.Items.Add(techitm)
+                UpdateTech()
             End If
-            currGY.Items.Add(techitm)
-            UpdateTech()
             haschanged = True
         End If
     End Sub
@@ -310,12 +317,14 @@ Public Class frmTech
                             ' Change handlers are attached only to controls whose property was
                             ' found, so the handlers can look the property up again by the same
                             ' name.
+                            RemoveHandler ctl.TextChanged, AddressOf txtTempFrom_TextChanged
                             AddHandler ctl.TextChanged, AddressOf txtTempFrom_TextChanged
                         End If
                     ElseIf TypeOf ctl Is CheckBox Then
                         Dim pi As Reflection.PropertyInfo = t.GetProperty(ctl.Name.Substring(3))
                         If pi IsNot Nothing Then
                             DirectCast(ctl, CheckBox).Checked = pi.GetValue(titm, Nothing)
+                            RemoveHandler DirectCast(ctl, CheckBox).CheckedChanged, AddressOf Checkbox_CheckedChange
                             AddHandler DirectCast(ctl, CheckBox).CheckedChanged, AddressOf Checkbox_CheckedChange
                         End If
                     End If
