@@ -81,7 +81,7 @@ Public Class jm
             Dim m As New MD5CryptoServiceProvider()
             Dim b As Byte() = New UTF8Encoding().GetBytes(S)
             Dim v As Byte() = m.ComputeHash(b)
-            Dim s2 As String = New ASCIIEncoding().GetString(v)
+            Dim s2 As String = BitConverter.ToString(v).Replace("-", "")
             Return s2
         End Function
 
