@@ -176,7 +176,7 @@ Public Class win32_2
         size = Marshal.SizeOf(DevBroadcastDeviceInterface)
         DevBroadcastDeviceInterface.dbcc_size = size
         Dim DevBroadcastDeviceInterfaceBuff As IntPtr = Marshal.AllocHGlobal(size)
-        Marshal.StructureToPtr(DevBroadcastDeviceInterface, DevBroadcastDeviceInterfaceBuff, True)
+        Marshal.StructureToPtr(DevBroadcastDeviceInterface, DevBroadcastDeviceInterfaceBuff, False)
 
         ' Flags 0 means the recipient is a window handle, so notifications arrive as window
         ' messages.
@@ -184,6 +184,8 @@ Public Class win32_2
         If hNotificationHandle = IntPtr.Zero Then
             Console.WriteLine(Marshal.GetLastWin32Error())
         End If
+        Marshal.DestroyStructure(DevBroadcastDeviceInterfaceBuff, GetType(DEV_BROADCAST_DEVICEINTERFACE_2))
+        Marshal.FreeHGlobal(DevBroadcastDeviceInterfaceBuff)
 
         Catch ex As Exception
 
@@ -412,7 +414,7 @@ ByVal dwDesiredAccess As UInteger, _
     '   PHIDP_PREPARSED_DATAPreparsedData
     '   );
     <DllImport("hid.dll")> _
-        Friend Shared Function HidD_FreePreparsedData(ByRef PreparsedData As IntPtr) As Boolean
+        Friend Shared Function HidD_FreePreparsedData(ByVal PreparsedData As IntPtr) As Boolean
     End Function
 
 
@@ -471,6 +473,7 @@ ByVal dwDesiredAccess As UInteger, _
         Public UsagePage As UInt16
         Public InputReportByteLength As UInt16
         Public OutputReportByteLength As UInt16
+        Public FeatureReportByteLength As UInt16
         ''' <summary>
         ''' Exactly 17 elements keep the fields after it at their native offsets.
         ''' </summary>
