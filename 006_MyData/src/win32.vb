@@ -54,7 +54,7 @@ Public Class win32
             HidD_GetHidGuid(usbGuid)
 
             ' The size of a DEV_BROADCAST_PORT structure.
-            devBroadcastDeviceInterface.dbcc_size = size
+            devBroadcastDeviceInterface.dbcc_size = Marshal.SizeOf(devBroadcastDeviceInterface)
             ' We are registering for a device interface (5), not a port or volume.
             devBroadcastDeviceInterface.dbcc_devicetype = 5
             devBroadcastDeviceInterface.dbcc_reserved = 0
@@ -64,13 +64,14 @@ Public Class win32
             ' Marshal this data to native memory.
             size = Marshal.SizeOf(devBroadcastDeviceInterface)
             Dim devBroadcastDeviceInterfaceBuffer As IntPtr = Marshal.AllocHGlobal(size)
-            Marshal.StructureToPtr(devBroadcastDeviceInterface, devBroadcastDeviceInterfaceBuffer, True)
+            Marshal.StructureToPtr(devBroadcastDeviceInterface, devBroadcastDeviceInterfaceBuffer, False)
 
             ' The third parameter is 0 indicating that a window handle is being passed.
             Dim returnValue As IntPtr = RegisterDeviceNotification(handle, devBroadcastDeviceInterfaceBuffer, 0)
             If returnValue = IntPtr.Zero Then
                 System.Console.WriteLine(Marshal.GetLastWin32Error())
             End If
+            Marshal.FreeHGlobal(devBroadcastDeviceInterfaceBuffer)
 
         Catch ex As Exception
         End Try
