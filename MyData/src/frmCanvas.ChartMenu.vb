@@ -796,7 +796,7 @@ Partial Public Class frmCanvas
         End If
     End Sub
 
-    Private Sub x(ByVal sender As Object, _
+    Private Sub dgvInfo_CellPainting(ByVal sender As Object, _
               ByVal e As System.Windows.Forms.DataGridViewCellPaintingEventArgs) Handles dgvInfo.CellPainting
         'add the column names to a List
         Dim colNameCollection As New List(Of String)
