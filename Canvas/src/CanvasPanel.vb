@@ -1283,10 +1283,10 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
 
                 If i <= CurrOven.Zone.Count - 1 Then
                     pts(i) = New Point(mintime, CurrOven.Zone(i).Temp)
-                    ' Each zone lasts Len × 60 / Speed seconds, converted to samples. Both
-                    ' operands of \ are rounded to whole numbers first, so Len 40, Speed 80
-                    ' and Interval 2 give 30 \ 2 = 15 samples.
-                    mintime += (CurrOven.Zone(i).Len * 60 / CurrOven.Speed) \ CurrFileInfo.Interval
+                    ' Each zone lasts Len × 60 / Speed seconds, rounded to whole seconds, then
+                    ' converted to whole samples, so Len 40, Speed 80 and Interval 2 give 15
+                    ' samples, and Interval 0.5 gives 60.
+                    mintime += Int(CLng(CurrOven.Zone(i).Len * 60 / CurrOven.Speed) / CurrFileInfo.Interval)
                 Else
                     pts(i) = New Point(mintime, CurrOven.Zone(i - 1).Temp)
                 End If
@@ -2249,8 +2249,8 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
         Ybei = DrawRect.Height / Me.RealRect.Height
         CRect = RealRect
         AddCheckBox(Lines.Count, Nothing)
-        ' CurrDataFile is set only by LoadDataFile. Nothing here keeps DelFromRight and
-        ' DelFromLeft from cutting another file's raw buffer.
+        ' CurrDataFile is set only by LoadDataFile. Dropped here, and in LoadDuiBiFile, so that
+        ' DelFromRight and DelFromLeft never cut another file's raw buffer.
         CurrDataFile = Nothing
         Return True
     End Function
@@ -2304,6 +2304,7 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
         Dim rows() As String
         CurrFileInfo.FileName = "文件对比"
         CurrFileInfo.FullFileName = "文件对比"
+        CurrDataFile = Nothing
         If Lines IsNot Nothing Then
             Lines.Clear()
         Else
@@ -2764,12 +2765,13 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
     End Sub
     Private Sub DelFromRight()
         ' c is the sample index under the press point, rounded to nearest. Press X 386,
-        ' DrawRect.Left 50, Xbei 2 and CRect.X 0 give 168, so samples 0 to 167 are kept. Every
-        ' line must hold at least c points, or Array.Copy throws.
-        Dim c As Integer = (MouseDownP.X - DrawRect.Left) / Xbei + CRect.X
+        ' DrawRect.Left 50, Xbei 2 and CRect.X 0 give 168, so samples 0 to 167 are kept. A press
+        ' left of the plot keeps none, and one past the longest line keeps all; a shorter line
+        ' keeps what it has.
+        Dim c As Integer = Math.Max(0, Math.Min((MouseDownP.X - DrawRect.Left) / Xbei + CRect.X, Lines.Max(Function(l) l.Line.Length)))
         For i As Integer = 0 To Lines.Count - 1
-            Dim p1(c - 1) As PointF
-            Array.Copy(Lines(i).Line, 0, p1, 0, c)
+            Dim p1(Math.Min(c, Lines(i).Line.Length) - 1) As PointF
+            Array.Copy(Lines(i).Line, 0, p1, 0, p1.Length)
             Lines(i).Line = p1
         Next
         CurrFileInfo.PointNum = c
@@ -2797,15 +2799,16 @@ Partial Public Class CanvasPanel : Inherits CanvasBase
     End Sub
 
     Private Sub DelFromLeft()
-        ' Everything before sample c is dropped, leaving Length - c points per line.
-        Dim c As Integer = (MouseDownP.X - DrawRect.Left) / Xbei + Me.CRect.X
+        ' Everything before sample c is dropped, leaving Length - c points per line, with c kept
+        ' between 0 and the longest line as in DelFromRight.
+        Dim c As Integer = Math.Max(0, Math.Min((MouseDownP.X - DrawRect.Left) / Xbei + Me.CRect.X, Lines.Max(Function(l) l.Line.Length)))
         For i As Integer = 0 To Lines.Count - 1
-            Dim p1(Lines(i).Line.Length - c - 1) As PointF
-            Array.Copy(Lines(i).Line, c, p1, 0, Lines(i).Line.Length - c)
+            Dim p1(Lines(i).Line.Length - Math.Min(c, Lines(i).Line.Length) - 1) As PointF
+            Array.Copy(Lines(i).Line, Lines(i).Line.Length - p1.Length, p1, 0, p1.Length)
             For j As Integer = 0 To p1.Length - 1
                 ' Shifted so X equals the array index again, which GetInfos and
                 ' SelectRevisePoint depend on.
-                p1(j).X -= c
+                p1(j).X = j
             Next
             Lines(i).Line = p1
         Next

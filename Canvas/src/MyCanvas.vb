@@ -2066,6 +2066,8 @@ Partial Public Class MyCanvas
         minWD = Integer.MaxValue
         CurrFileInfo.FileName = "文件对比"
         CurrFileInfo.FullFileName = "文件对比"
+        ' The clear tools cut CurrDataFile's raw buffer, which is no longer the one shown.
+        CurrDataFile = Nothing
         If Lines IsNot Nothing Then
             Lines.Clear()
         Else
@@ -2475,10 +2477,10 @@ Partial Public Class MyCanvas
         RaiseEvent ChannelDoubelClick(Me, Nothing)
     End Sub
     Private Sub DelFromRight()
-        Dim index As Int32 = CInt((Me.MouseDownP.X - Me.DrawRect.Left) / Me.Xbei + Me.CRect.X)
+        Dim index As Int32 = Math.Max(0, Math.Min(CInt((Me.MouseDownP.X - Me.DrawRect.Left) / Me.Xbei + Me.CRect.X), Lines.Max(Function(l) l.Line.Length)))
         For k As Integer = 0 To Lines.Count - 1
-            Dim ps(index - 1) As PointF
-            Array.Copy(Lines(k).Line, 0, ps, 0, index)
+            Dim ps(Math.Min(index, Lines(k).Line.Length) - 1) As PointF
+            Array.Copy(Lines(k).Line, 0, ps, 0, ps.Length)
             Lines(k).Line = ps
         Next
         CurrFileInfo.PointNum = index
@@ -2498,13 +2500,13 @@ Partial Public Class MyCanvas
         End If
     End Sub
     Private Sub DelFromLeft()
-        Dim index As Int32 = CInt((Me.MouseDownP.X - Me.DrawRect.Left) / Me.Xbei + Me.CRect.X)
+        Dim index As Int32 = Math.Max(0, Math.Min(CInt((Me.MouseDownP.X - Me.DrawRect.Left) / Me.Xbei + Me.CRect.X), Lines.Max(Function(l) l.Line.Length)))
 
         For i As Integer = 0 To Lines.Count - 1
-            Dim ps(Lines(i).Line.Length - index - 1) As PointF
-            Array.Copy(Lines(i).Line, index, ps, 0, Lines(i).Line.Length - index)
+            Dim ps(Lines(i).Line.Length - Math.Min(index, Lines(i).Line.Length) - 1) As PointF
+            Array.Copy(Lines(i).Line, Lines(i).Line.Length - ps.Length, ps, 0, ps.Length)
             For k1 As Integer = 0 To ps.Length - 1
-                ps(k1).X -= index
+                ps(k1).X = k1
             Next
             Lines(i).Line = ps
         Next

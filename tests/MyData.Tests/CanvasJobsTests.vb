@@ -74,6 +74,17 @@ Public Class CanvasJobsTests
             GetType(MyCanvas).GetMethod(h, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(hb, {Nothing, at})
         Next
         Assert.Equal(120, hb.Lines(0).Line(0).Y)
+        ' In a compare opened after a .dat file, a cut leaves that file's samples whole.
+        Dim b As New ByteArray
+        For i = 0 To 9 : b.WriteShort(CShort(250 + i)) : Next
+        Dim d As New DataFile With {.Data = New Model.FileInfo With {.Temp = b.ToArray, .Length = 10, .ChannelNum = 1, .Inteval = 1}}
+        hb.LoadDataFile(d, "one.dat")
+        Assert.True(hb.LoadDuiBiFile(New ArrayList From {fn}, New List(Of Integer) From {0}))
+        hb.MouseOperate = pub.MO.DelLeft
+        For Each h In {"PictureBox1_MouseDown", "PictureBox1_MouseUp"}
+            GetType(MyCanvas).GetMethod(h, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(hb, {Nothing, at})
+        Next
+        Assert.Equal(10, d.Data.Length)
     End Sub
 
     <Fact>

@@ -96,6 +96,14 @@ Public Class ChartJobsTests
             Pick(f, "tsmDelLeft")
             Drag(hb, MouseButtons.Left, at, at)
             Assert.Equal(70, hb.Lines(0).Line(0).Y)
+            ' Pressed past the last sample, the right cut keeps every sample; pressed left of the
+            ' plot, so does the left cut.
+            For Each cut In {("tsmDelRight", hb.DrawRect.Right), ("tsmDelLeft", hb.DrawRect.Left - 20)}
+                OnDialog(Sub(d) d.DialogResult = DialogResult.Yes)
+                Pick(f, cut.Item1)
+                Drag(hb, MouseButtons.Left, New Point(cut.Item2, at.Y), New Point(cut.Item2, at.Y))
+                Assert.Equal(81, hb.Lines(0).Line.Length)
+            Next
             ' Closing, the save answered Yes, where the CSV can't be written: the error is shown
             ' and the window stays open.
             File.Delete(hb.CurrFileInfo.FullFileName)
