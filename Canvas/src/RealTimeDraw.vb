@@ -344,8 +344,9 @@ Public Class RealTimeDraw
             If datas.Count > 0 Then
                 Dim j As Integer = 0
                 For i = 0 To datas.Count - 1
-                    ' Series can differ in length because zero readings are not stored.
-                    If datas(i).Count > j Then j = datas(i).Count
+                    ' Zero readings are not stored, so a series can be shorter than the run. Each
+                    ' sample since Clear, StartPos of them, counts.
+                    If datas(i).Count > 0 Then j = StartPos
                 Next
                 Return j
             Else
@@ -512,11 +513,11 @@ Public Class RealTimeDraw
             End While
             MinTin = Tin
             ' Rounds the top up to a whole tick. With MinTin 20, 151 becomes 8 * 20 = 160, and 160
-            ' stays 160.
-            FirstMaxTempDisplay = ((FirstMaxTempDisplay \ MinTin) + Math.Min(FirstMaxTempDisplay Mod MinTin, 1)) * MinTin
+            ' stays 160. The fields are set, not the properties, whose Init would put MinTin back to 20.
+            _max = ((FirstMaxTempDisplay \ MinTin) + Math.Min(FirstMaxTempDisplay Mod MinTin, 1)) * MinTin
             ' Rounds the bottom down to a whole tick. With MinTin 20, -13 \ 20 = 0 and the
             ' remainder is not zero, so the result is -20.
-            FirstMinTempDisplay = ((FirstMinTempDisplay \ MinTin) - Math.Min(Math.Abs(FirstMinTempDisplay Mod MinTin), 1)) * MinTin
+            _min = ((FirstMinTempDisplay \ MinTin) - Math.Min(Math.Abs(FirstMinTempDisplay Mod MinTin), 1)) * MinTin
 
             ScaleRate = myHeight / (FirstMaxTempDisplay - FirstMinTempDisplay)
             Center = ((FirstMaxTempDisplay - FirstMinTempDisplay) \ 2 + FirstMinTempDisplay) * ScaleRate
@@ -569,11 +570,12 @@ Public Class RealTimeDraw
         g.TranslateTransform(50, pic.Height - 30 + FirstMinTempDisplay * ScaleRate)
         g.ScaleTransform(1, -1)
 
-        For i = 0 To datas.Count - 1
+        ' A series is drawn in its channel list entry's colour; one without an entry, as after
+        ' Clear, is not drawn.
+        For i = 0 To Math.Min(datas.Count, ChannelList1.Items.Count) - 1
 
-            ' The channel list must hold at least as many items as there are series.
             If ChannelList1.Items(i).Checked Then
-                myPen.Color = Channel(i).Color
+                myPen.Color = ChannelList1.Items(i).BackColor
                 If ChannelList1.Items(i).Selected Then myPen.Width = 2 Else myPen.Width = 1
 
 
@@ -635,7 +637,7 @@ Public Class RealTimeDraw
                     ' Shorter series show no value at positions they don't reach.
                     If datas(i).Count > ByPos Then
                         gr.DrawString((i + 1) & "-> " & datas(i).Item(ByPos).Y.ToString("#0.0"),
-                                              Me.Font, New SolidBrush(Me.Channel(i).Color), Me.Width - 160, 10 + i * 20)
+                                              Me.Font, New SolidBrush(ChannelList1.Items(i).BackColor), Me.Width - 160, 10 + i * 20)
                     End If
                 Next
             Catch ex As Exception
@@ -657,6 +659,8 @@ Public Class RealTimeDraw
         Dim b As Pen = New Pen(GridLineColor)
         b.DashPattern = {4, 3}
         b.DashStyle = DashStyle.Custom
+        ' Made once per call and disposed at the end, since this runs on every redraw.
+        Dim d2 As New Pen(KeduColor, 2), kb As New SolidBrush(KeduColor), gp As New Pen(Color.Green, 1)
 
         Dim l As Single
 
@@ -664,6 +668,7 @@ Public Class RealTimeDraw
 
         Try
             If pic.Width > 0 And pic.Height > 0 Then
+                If ruleImg IsNot Nothing Then ruleImg.Dispose()
                 ruleImg = New Bitmap(pic.Width, pic.Height)
                 g = Graphics.FromImage(ruleImg)
 
@@ -681,10 +686,10 @@ Public Class RealTimeDraw
                     If Not i = FirstMinTempDisplay Then
                         g.DrawLine(b, 50, l + 10, pic.Width, l + 10)
                     End If
-                    g.DrawLine(New Pen(d.Color, 2), 40, l + 10, 50, l + 10)
-                    g.DrawString(i, Font, New SolidBrush(KeduColor), 42 - s.Width, l + 5)
+                    g.DrawLine(d2, 40, l + 10, 50, l + 10)
+                    g.DrawString(i, Font, kb, 42 - s.Width, l + 5)
                 Next
-                g.DrawLine(New Pen(KeduColor), 50, myHeight \ 2 + Center + 10 - FirstMinTempDisplay * ScaleRate, 50,
+                g.DrawLine(d, 50, myHeight \ 2 + Center + 10 - FirstMinTempDisplay * ScaleRate, 50,
                                myHeight \ 2 + Center - FirstMaxTempDisplay * ScaleRate + 10)
 
                 ' The same pixels per sample as the horizontal scale in StartDraw, so ticks line
@@ -718,7 +723,7 @@ Public Class RealTimeDraw
                             ' Seconds divided by speed gives samples, and samples times step_
                             ' gives pixels.
                             Dim Width As Decimal = (i / _speed) * step_
-                            g.DrawLine(New Pen(Color.Green, 1), 50 + Width, Me.Height - 30, 50 + Width, Me.Height - 25)
+                            g.DrawLine(gp, 50 + Width, Me.Height - 30, 50 + Width, Me.Height - 25)
                         End If
                     Next
                     '绘画前面时间
@@ -737,22 +742,23 @@ Public Class RealTimeDraw
                                     txt = dt.ToString("hh")
                             End Select
                             s = g.MeasureString(txt, Font)
-                            g.DrawLine(New Pen(d.Color, 2), 50 + Width, Me.Height - 30, 50 + Width, Me.Height - 20)
+                            g.DrawLine(d2, 50 + Width, Me.Height - 30, 50 + Width, Me.Height - 20)
                             ' Centres the label under its tick.
-                            g.DrawString(txt, Font, New SolidBrush(KeduColor), 50 - s.Width \ 2 + Width, Me.Height - 17)
+                            g.DrawString(txt, Font, kb, 50 - s.Width \ 2 + Width, Me.Height - 17)
                         Else
                             g.DrawLine(d, 50 + Width, Me.Height - 30, 50 + Width, Me.Height - 25)
                         End If
                     Next
                 End If
 
-                g.DrawLine(New Pen(KeduColor), 50, Me.Height - 30, Me.Width - 100, Me.Height - 30)
+                g.DrawLine(d, 50, Me.Height - 30, Me.Width - 100, Me.Height - 30)
             End If
         Catch ex As Exception
             Console.WriteLine(ex.Message)
         End Try
         ' Placed after the Try block, so the Graphics is released even when drawing fails.
         If Not g Is Nothing Then g.Dispose()
+        d.Dispose() : b.Dispose() : d2.Dispose() : kb.Dispose() : gp.Dispose()
     End Sub
 
     '得到距离下一个整段时间的秒数
@@ -819,11 +825,16 @@ Public Class RealTimeDraw
         Dim bw As New ByteArray
         Dim i, j As Integer
         For i = 0 To datas.Count - 1
-            ' Uses the length of the first series for every series, so none may be shorter than
-            ' it. The data is written oldest first.
-            For j = datas(0).Count - 1 To 0 Step -1
-                ' Multiplied by 10 so that one decimal place survives in a 16-bit field.
-                bw.WriteShort(datas(i)(j).Y * 10)
+            ' Every series gets DataNum samples, written oldest first, each at its own sample X;
+            ' a zero reading, which was not stored, is written as 0.
+            Dim k As Integer = datas(i).Count - 1
+            For j = 0 To DataNum - 1
+                If k >= 0 AndAlso datas(i)(k).X = j Then
+                    ' Multiplied by 10 so that one decimal place survives in a 16-bit field.
+                    bw.WriteShort(datas(i)(k).Y * 10) : k -= 1
+                Else
+                    bw.WriteShort(0)
+                End If
             Next
         Next
         Return bw.ToArray
@@ -839,15 +850,18 @@ Public Class RealTimeDraw
         Dim str As New System.Text.StringBuilder
         Dim i, j As Integer
         Const yyyystr As String = "yyyy-MM-dd,"
-        Const ststr As String = "hh:mm:ss"
+        Const ststr As String = "HH:mm:ss"
         Dim secondstr As String = ststr
         Dim dt As DateTime = StartTime
         ' Adds tenths of a second so that rows less than a second apart get distinct timestamps.
         If _speed < 1 Then secondstr += ".f"
 
+        ' The next index to write per series, from the oldest, the highest, down.
+        Dim k(datas.Count - 1) As Integer
+        For i = 0 To datas.Count - 1 : k(i) = datas(i).Count - 1 : Next
         Try
             ' Goes from the highest index, the oldest sample, to 0, so rows run forward in time
-            ' from StartTime.
+            ' from StartTime. Row j is sample X DataNum - 1 - j.
             For j = DataNum - 1 To 0 Step -1
 
                 str.Append(dt.ToString(yyyystr))
@@ -855,10 +869,10 @@ Public Class RealTimeDraw
 
                 '从第一个通道开始获取第j个时刻的值，每个数据表示温度
                 For i = 0 To datas.Count - 1
-                    ' A missing value leaves an empty field, so every row keeps one column per
-                    ' series.
-                    If datas(i).Count > j Then
-                        str.Append("," & datas(i)(j).Y.ToString)
+                    ' A zero reading, which was not stored, leaves an empty field, so every row
+                    ' keeps one column per series.
+                    If k(i) >= 0 AndAlso datas(i)(k(i)).X = DataNum - 1 - j Then
+                        str.Append("," & datas(i)(k(i)).Y.ToString) : k(i) -= 1
                     Else
                         str.Append(",")
                     End If

@@ -171,9 +171,9 @@ Public Class frmReal
 
         Dim Chans As List(Of ChannelSet) = MyDataBase.SelectAll(Of ChannelSet)()
         ' Uses the smaller of the stored channel count and the device count, but never less than
-        ' 1. For example, 8 stored and 6 on the device gives 6.
+        ' 1 while any is stored. For example, 8 stored and 6 on the device gives 6.
         Dim cnum As Integer = Math.Min(Chans.Count, ModbusHlp.ChannelNum)
-        cnum = Math.Max(cnum, 1)
+        cnum = Math.Max(cnum, Math.Min(Chans.Count, 1))
         rd1.Channel = New ChannelInfo(cnum - 1) {}
         For i As Integer = 0 To cnum - 1
             rd1.Channel(i) = New ChannelInfo With {

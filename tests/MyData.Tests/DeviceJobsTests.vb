@@ -148,6 +148,26 @@ Public Class DeviceJobsTests
     End Sub
 
     <Fact>
+    Public Sub RealTime_WithNoChannelSettingsStored()
+        Using main = FileReportJobsTests.StartMain()
+            link.Replies(7) = HelperTests.Frame(7, 0, &HFA, 1, 0) ' 25.0, 25.6
+            h.ChannelNum = 2 : h.CurrHelper = link
+            frmmodule.ModbusHlp = h
+            XMLDB.MyDataBase.DATAPATH = Path.Combine(FileReportJobsTests.Dir, "DATA" & Guid.NewGuid().ToString("N"))
+            Using f As New frmReal
+                f.Show()
+                Dim rd = CanvasJobsTests.Friendly(Of Canvas.RealTimeDraw)(f, "rd1")
+                CanvasJobsTests.Run(f, "tsbStart_Click", Nothing, EventArgs.Empty)
+                ' Readings keep coming, and the chart keeps drawing them, in its list's default colours.
+                PumpUntil(Function() rd.DataNum >= 3)
+                Assert.True(rd.DataNum >= 3)
+                CanvasJobsTests.Run(f, "btnStop_Click", Nothing, EventArgs.Empty)
+            End Using
+            main.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RealTimeReadings_WithANoSensorChannel()
         link.Replies(7) = HelperTests.Frame(7, 0, &HFA, &HFC, &H18, 2, &H9A) ' 25.0, -100.0, 66.6
         WaitFor(pubdef.DataType.TempUpdate)
