@@ -392,8 +392,9 @@ Partial Public Class frmCanvas
                 If cfg.RptTwoPoint Then
                     ' The comparison table is placed only if its full height (RowCount * CellH +
                     ' 65) fits below CurrY. Otherwise the whole table moves to the next page.
-                    If (pr.pRect.Bottom - pr.CurrY) < ((dgvTwoPoint.RowCount) * pr.CellH + 65) Then
-                        e.HasMorePages = True : pr.PageCount += 1 : Exit Sub
+                    ' A table taller than a whole page is printed from the top of its own page.
+                    If (pr.pRect.Bottom - pr.CurrY) < ((dgvTwoPoint.RowCount) * pr.CellH + 65) AndAlso pr.CurrY > 50 Then
+                        e.HasMorePages = True : pr.PageCount += 1 : pr.CurrY = 50 : Exit Sub
                     End If
                     ' Column blocks of the comparison table are printed until TwoCol reaches the
                     ' column count. When a block leaves too little room for the next one, the loop
@@ -405,7 +406,7 @@ Partial Public Class frmCanvas
                             Exit Do
                         Else
                             If (pr.pRect.Bottom - pr.CurrY) < ((dgvTwoPoint.RowCount) * pr.CellH + 65) Then
-                                e.HasMorePages = True : pr.PageCount += 1 : Exit Do
+                                e.HasMorePages = True : pr.PageCount += 1 : pr.CurrY = 50 : Exit Do
                             End If
                         End If
                     Loop

@@ -19,10 +19,10 @@ Public Class pdilog
             PrintDialog1.PrinterSettings = PPC1.Document.PrinterSettings
             If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 PPC1.Document.PrinterSettings = PrintDialog1.PrinterSettings
+                ' The preview left its preview controller on the document; this prints to paper.
+                PPC1.Document.PrintController = New Printing.StandardPrintController
+                PPC1.Document.Print()
             End If
-            ' The preview left its preview controller on the document; this prints to paper.
-            PPC1.Document.PrintController = New Printing.StandardPrintController
-            PPC1.Document.Print()
         Catch ex As Exception
 
         End Try

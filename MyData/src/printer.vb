@@ -151,8 +151,9 @@ Public Class printer
                 If Not twopointPrinted Then
                     If cfg.RptTwoPoint Then
                         ' If the whole two-point table won't fit, a new page is started without
-                        ' drawing, and the next pass retries at its top.
-                        If pRect.Bottom - CurrY < form.dgvTwoPoint.RowCount * CellH + 65 Then
+                        ' drawing, and the next pass retries at its top, where it is drawn even
+                        ' when it is taller than the page.
+                        If pRect.Bottom - CurrY < form.dgvTwoPoint.RowCount * CellH + 65 AndAlso CurrY > 50 Then
                             b = True
                             PageCount += 1
                             CurrY = 50
@@ -560,7 +561,7 @@ below:
             Dim brush As New SolidBrush(form.dgvFenxi.Rows(rowIndex).Cells(0).Style.ForeColor)
             gr.DrawString(str, font, brush, rectf, stf)
         Next
-        CurrY += rect_d.Bottom
+        CurrY = rect_d.Bottom
         ' The next block starts after this one's columns. After the last column it moves to the
         ' next row band at column 1, and rows wrap to 0 after the last row.
         analyCol_S = analyCol_E + 1

@@ -50,8 +50,15 @@ Public Class PrintJobsTests
                               For i = 1 To 5 : Application.DoEvents() : Next
                           End Sub)
                 Assert.True(doc.PrintController.IsPreview)
-                ' The preview's Print button, its print dialog cancelled: the page goes to the printer.
+                ' The preview's Print button, its print dialog cancelled: nothing is printed.
                 Answering(Sub() Friendly(Of ToolStripButton)(p, "ToolStripButton1").PerformClick())
+                Assert.True(doc.PrintController.IsPreview)
+            End Using
+            Using p As New pdilog(Pr(f))
+                Friendly(Of PrintPreviewControl)(p, "PPC1").Document = doc
+                Answering(Sub() p.Show())
+                ' Its print dialog answered OK: the page goes to the printer.
+                Answering(Sub() Friendly(Of ToolStripButton)(p, "ToolStripButton1").PerformClick(), Sub(d) d.AcceptButton.PerformClick())
                 Assert.False(doc.PrintController.IsPreview)
             End Using
             f.Close()
@@ -141,6 +148,38 @@ Public Class PrintJobsTests
             Assert.Equal(scales(0), scales(1))
             f.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TwoPointTableTooTallForTheBandIsPrintedOnTheNextPage()
+        For Each channels In {12, 24}
+            Using f = FileReportJobsTests.StartMain(), b As New Bitmap(1024, 724), g = Graphics.FromImage(b)
+                Dim t As New Tech With {.Name = "R1"}
+                t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
+                MyDataBase.Insert(Of Tech)(t)
+                f.OpenCSVFile(FileReportJobsTests.Csv(channels))
+                Dim hb = FileReportJobsTests.HB(f)
+                hb.LstTwoPoint.Add(New TwoPointInfo With {.StartX = 10, .EndX = 40})
+                frmmodule.FillTwoPoint(hb, Friendly(Of myMultiColHeaderDgv.MultiColHeaderDgv)(f, "dgvTwoPoint"), hb.LstTwoPoint)
+                frmmodule.cfg.RptGeneral = False : frmmodule.cfg.RptTwoPoint = True
+                Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument"), pages = 0, e As Printing.PrintPageEventArgs
+                doc.PrintController = New Printing.StandardPrintController
+                Pr(f).init()
+                ' 12 rows fit a 624 px page but not the band below the chart; 24 rows (665 px) fit no page.
+                Do
+                    e = New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 924, 624), New Rectangle(0, 0, 1024, 724), Nothing)
+                    Run(f, "PDocument_PrintPage", doc, e)
+                    pages += 1
+                Loop While e.HasMorePages AndAlso pages < 9
+                Assert.Equal(2, pages)
+                ' The analysis block ends where its frame does: its rows, title and header below where it started.
+                Dim p As New printer(f)
+                p.init() : p.CurrY = 300
+                p.PrintGrid()
+                Assert.Equal(300 + (p.analyRow_E + 1) * p.CellH + 75, p.CurrY)
+                f.Close()
+            End Using
+        Next
     End Sub
 
     <Fact>
