@@ -136,7 +136,7 @@ Public Module frmmodule
 
         Select Case tArr.Length
             Case 3
-                endT = Date.ParseExact(s, "h:m:s", Nothing)
+                endT = Date.ParseExact(s, "H:m:s", Nothing)
             Case 2
                 endT = Date.ParseExact(s, "m:s", Nothing)
             Case 1
@@ -970,7 +970,8 @@ Public Module frmmodule
                         endIndex = tTo
                     End If
                     Dim endY = Line(endIndex).Y
-                    tmpList.Add((endY - startY) / jg)
+                    ' A clipped last step is divided by its own share of jg.
+                    tmpList.Add((endY - startY) / (jg * (endIndex - i) / jgNum))
                     i = endIndex
                 Loop While i < tTo
             End If
