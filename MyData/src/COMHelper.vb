@@ -29,6 +29,9 @@ Public Class COMHelper
                 ' very first write never waits.
                 If span.TotalMilliseconds < 500 Then Threading.Thread.Sleep(TimeSpan.FromMilliseconds(500) - span)
 
+                ' Reset before the write clears any signal left by earlier replies, so only a reply
+                ' to this write counts, even one that comes before the watcher starts.
+                OutTimeEvent.Reset()
                 SP.Write(bt, 0, bt.Length)
                 lastsend = Now
 
@@ -60,9 +63,6 @@ Public Class COMHelper
 
     Private Sub CheckTimeOut()
         Try
-            ' Reset clears any signal left by earlier replies, so only a reply that arrives
-            ' after this point counts.
-            OutTimeEvent.Reset()
             ' DataReceived sets the event. With no reply within 1000 ms, an established link
             ' is dropped through DisConnect.
             If OutTimeEvent.WaitOne(1000) Then
