@@ -341,17 +341,9 @@ Public Class RealTimeDraw
     ''' <remarks></remarks>
     Public ReadOnly Property DataNum As Integer
         Get
-            If datas.Count > 0 Then
-                Dim j As Integer = 0
-                For i = 0 To datas.Count - 1
-                    ' Zero readings are not stored, so a series can be shorter than the run. Each
-                    ' sample since Clear, StartPos of them, counts.
-                    If datas(i).Count > 0 Then j = StartPos
-                Next
-                Return j
-            Else
-                Return 0
-            End If
+            ' Zero readings are not stored, so a series can be shorter than the run. Once any
+            ' series holds a reading, each sample since Clear, StartPos of them, counts.
+            Return If(HaveData, StartPos, 0)
         End Get
     End Property
 
