@@ -70,9 +70,7 @@ Public Class CanvasJobsTests
         Assert.True(hb.LoadCSVFile(fn))
         hb.MouseOperate = pub.MO.SubClipCurveLeft
         Dim at As New MouseEventArgs(MouseButtons.Left, 1, CInt(hb.DrawRect.Left + 2 * hb.Xbei), hb.DrawRect.Top + 10, 0)
-        For Each h In {"PictureBox1_MouseDown", "PictureBox1_MouseUp"}
-            GetType(MyCanvas).GetMethod(h, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(hb, {Nothing, at})
-        Next
+        For Each h In {"PictureBox1_MouseDown", "PictureBox1_MouseUp"} : Run(hb, h, Nothing, at) : Next
         Assert.Equal(120, hb.Lines(0).Line(0).Y)
         ' In a compare opened after a .dat file, a cut leaves that file's samples whole.
         Dim b As New ByteArray
@@ -81,9 +79,7 @@ Public Class CanvasJobsTests
         hb.LoadDataFile(d, "one.dat")
         Assert.True(hb.LoadDuiBiFile(New ArrayList From {fn}, New List(Of Integer) From {0}))
         hb.MouseOperate = pub.MO.DelLeft
-        For Each h In {"PictureBox1_MouseDown", "PictureBox1_MouseUp"}
-            GetType(MyCanvas).GetMethod(h, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(hb, {Nothing, at})
-        Next
+        For Each h In {"PictureBox1_MouseDown", "PictureBox1_MouseUp"} : Run(hb, h, Nothing, at) : Next
         Assert.Equal(10, d.Data.Length)
     End Sub
 

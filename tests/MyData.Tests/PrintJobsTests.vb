@@ -34,6 +34,29 @@ Public Class PrintJobsTests
         Return CType(GetType(frmCanvas).GetField("pr", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), printer)
     End Function
 
+    ' Stores recipe R1, whose peak-temperature step gives the analysis grid a column to print.
+    Private Shared Sub StoreRecipe()
+        Dim t As New Tech With {.Name = "R1"}
+        t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
+        MyDataBase.Insert(Of Tech)(t)
+    End Sub
+
+    ' Prints f's report through its PrintPage handler, 9 pages at most, each page drawn on the one
+    ' Graphics, as Mono's printer hands it out (Print itself needs a printer); gives each page's scale.
+    Private Shared Function PrintedScales(f As frmCanvas) As List(Of Single)
+        Using b As New Bitmap(1024, 724), g = Graphics.FromImage(b)
+            Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument"), scales As New List(Of Single), e As Printing.PrintPageEventArgs
+            doc.PrintController = New Printing.StandardPrintController
+            Pr(f).init()
+            Do
+                e = New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 924, 624), New Rectangle(0, 0, 1024, 724), Nothing)
+                Run(f, "PDocument_PrintPage", doc, e)
+                scales.Add(g.Transform.Elements(0))
+            Loop While e.HasMorePages AndAlso scales.Count < 9
+            Return scales
+        End Using
+    End Function
+
     Private Shared Function Dark(b As Bitmap, x As Integer, y As Integer) As Boolean
         Return b.GetPixel(x, y).GetBrightness() < 0.5
     End Function
@@ -128,22 +151,12 @@ Public Class PrintJobsTests
 
     <Fact>
     Public Sub LaterPrintedPagesHaveTheFirstPagesScale()
-        Using f = FileReportJobsTests.StartMain(), b As New Bitmap(1024, 724), g = Graphics.FromImage(b)
-            Dim t As New Tech With {.Name = "R1"}
-            t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
-            MyDataBase.Insert(Of Tech)(t)
+        Using f = FileReportJobsTests.StartMain()
+            StoreRecipe()
             f.OpenCSVFile(FileReportJobsTests.Csv(2))
             ' The analysis block fills the band below the chart, so the two-point block goes to page 2.
             frmmodule.cfg.RptTwoPoint = True
-            Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument"), scales As New List(Of Single), e As Printing.PrintPageEventArgs
-            doc.PrintController = New Printing.StandardPrintController
-            Pr(f).init()
-            ' Each page is drawn on the one Graphics, as Mono's printer hands it out (Print itself needs a printer).
-            Do
-                e = New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 924, 624), New Rectangle(0, 0, 1024, 724), Nothing)
-                Run(f, "PDocument_PrintPage", doc, e)
-                scales.Add(g.Transform.Elements(0))
-            Loop While e.HasMorePages AndAlso scales.Count < 9
+            Dim scales = PrintedScales(f)
             Assert.Equal(2, scales.Count)
             Assert.Equal(scales(0), scales(1))
             f.Close()
@@ -153,25 +166,15 @@ Public Class PrintJobsTests
     <Fact>
     Public Sub TwoPointTableTooTallForTheBandIsPrintedOnTheNextPage()
         For Each channels In {12, 24}
-            Using f = FileReportJobsTests.StartMain(), b As New Bitmap(1024, 724), g = Graphics.FromImage(b)
-                Dim t As New Tech With {.Name = "R1"}
-                t.Items.Add(New TechItem(TechStyle.峰值温度) With {.TempFrom = 235, .TempTo = 245})
-                MyDataBase.Insert(Of Tech)(t)
+            Using f = FileReportJobsTests.StartMain()
+                StoreRecipe()
                 f.OpenCSVFile(FileReportJobsTests.Csv(channels))
                 Dim hb = FileReportJobsTests.HB(f)
                 hb.LstTwoPoint.Add(New TwoPointInfo With {.StartX = 10, .EndX = 40})
                 frmmodule.FillTwoPoint(hb, Friendly(Of myMultiColHeaderDgv.MultiColHeaderDgv)(f, "dgvTwoPoint"), hb.LstTwoPoint)
                 frmmodule.cfg.RptGeneral = False : frmmodule.cfg.RptTwoPoint = True
-                Dim doc = Friendly(Of Printing.PrintDocument)(f, "PDocument"), pages = 0, e As Printing.PrintPageEventArgs
-                doc.PrintController = New Printing.StandardPrintController
-                Pr(f).init()
                 ' 12 rows fit a 624 px page but not the band below the chart; 24 rows (665 px) fit no page.
-                Do
-                    e = New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 924, 624), New Rectangle(0, 0, 1024, 724), Nothing)
-                    Run(f, "PDocument_PrintPage", doc, e)
-                    pages += 1
-                Loop While e.HasMorePages AndAlso pages < 9
-                Assert.Equal(2, pages)
+                Assert.Equal(2, PrintedScales(f).Count)
                 ' The analysis block ends where its frame does: its rows, title and header below where it started.
                 Dim p As New printer(f)
                 p.init() : p.CurrY = 300
